@@ -126,7 +126,7 @@ Partial Public Class frmMain
             'パスワード
             If Not strPassword = "" Then
                 Try
-                    strEncStr = EncryptString(strPassword, "ENCRYPTION_KEY_PLACEHOLDER")
+                    strEncStr = EncryptString(strPassword, ENCRYPTION_KEY)
                     streamSave.WriteLine(strEncStr)
                 Catch
                 End Try

@@ -277,7 +277,7 @@ Partial Class frmMain
         End Try
     End Sub
 
-    Sub DispDBList()
+    Friend Sub DispDBList(Optional ByVal vAdapter As OleDbDataAdapter = Nothing)
         Dim ComCon As OleDbConnection
         Dim ComCon2 As OleDbDataAdapter
         Dim vCnt As Integer
@@ -290,7 +290,7 @@ Partial Class frmMain
             ComCon = New OleDbConnection(strConn)
             ' The column order here fixes the grid indices 0 to 7 used below and in btnDisp: 0 is
             ' ID, 1 is title, 2 is type and 3 is file name.
-            ComCon2 = New OleDbDataAdapter("SELECT ID, タイトル, タイプ, ファイル名 , 登録者, 作成日, 登録日, 説明 from Mypc_data order by id", ComCon)
+            ComCon2 = If(vAdapter, New OleDbDataAdapter("SELECT ID, タイトル, タイプ, ファイル名 , 登録者, 作成日, 登録日, 説明 from Mypc_data order by id", ComCon))
             dtSet.Reset()
             ComCon2.Fill(dtSet, "アドレステーブル")
 

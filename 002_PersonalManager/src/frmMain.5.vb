@@ -333,7 +333,7 @@ Partial Public Class frmMain
             strUserName = strArray(3)
             strData = strArray(4)
             Try
-                strPassword = DecryptString(strData, "YOUR_ENCRYPTION_KEY")
+                strPassword = DecryptString(strData, ENCRYPTION_KEY)
             Catch
                 strPassword = strArray(4)
             End Try
