@@ -523,7 +523,7 @@ Partial Public Class frmMain
 
     End Function
 
-    Private Sub ClearResistItems()
+    Private Sub ClearResistItems() Handles grpResist.MouseDoubleClick
         txtFilePath.Text = ""
         txtTitle.Text = ""
         DTP1.Text = ""

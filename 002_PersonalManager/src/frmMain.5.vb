@@ -30,7 +30,8 @@ Partial Public Class frmMain
                 wfoParent = WebFolderInfo.CreateSubWebFolderInstance(vstrType, wfoRoot)
             End If
 
-            wfiDownload = WebFileInfo.CreateWebFileInstance(vstrFile, wfoParent)
+            ' The remote file is named by the file part of vstrFile, which in overwrite mode is a local path.
+            wfiDownload = WebFileInfo.CreateWebFileInstance(Microsoft.VisualBasic.Right(vstrFile, Len(vstrFile) - InStrRev(vstrFile, "\")), wfoParent)
             blnExist = Sky1.IsWebFileExists(wfiDownload)
             ' When the remote file does not exist, nothing is downloaded and no message is shown.
             If blnExist Then

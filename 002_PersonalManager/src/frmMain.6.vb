@@ -11,7 +11,7 @@ Imports System.Runtime.InteropServices
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private Sub UpdateRecord()
+    Private Sub UpdateRecord() Handles btnEdit.Click
 
         Dim intResult As Integer
         Dim intCurRow As Integer

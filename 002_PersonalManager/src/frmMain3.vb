@@ -83,4 +83,66 @@ Partial Public Class frmMain
         DispDBList()
     End Sub
 
+    Private Sub txtFilePath_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFilePath.Enter, txtFilePath.MouseDown, txtTitle.Enter, txtTitle.MouseDown
+        CType(sender, TextBox).SelectAll()
+    End Sub
+
+    Private Sub txtFilePath_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtFilePath.MouseMove, txtTitle.MouseMove
+        ToolTip1.SetToolTip(sender, sender.Text)
+    End Sub
+
+    Private Sub txtFilePath_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtFilePath.KeyDown
+        If e.KeyCode = Keys.Enter Then btnPreview_Click(Nothing, Nothing)
+    End Sub
+
+    Private Sub txtItem1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtItem1.KeyDown, txtitem2.KeyDown
+        If e.KeyCode = Keys.Enter Then btnSearch_Click(Nothing, Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the inputs that the chosen key searches with. For ﾌｧｲﾙﾀｲﾌﾟ cmbSmode lists the
+    ''' registered types; other keys give it back its first list.
+    ''' </summary>
+    Private Sub cmbSearchKey_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSearchKey.SelectedIndexChanged
+        Dim blnType As Boolean = (cmbSearchKey.Text = "ﾌｧｲﾙﾀｲﾌﾟ")
+        Dim blnDate As Boolean = (cmbSearchKey.Text = "作成日" Or cmbSearchKey.Text = "登録日")
+        Dim i As Integer
+
+        txtItem1.Visible = Not blnType
+        lblSearchKey.Visible = Not blnType
+        txtitem2.Visible = blnDate
+        lblFromTo.Visible = blnDate
+        cmbSmode.Visible = blnType
+        lblSearchMode.Visible = blnType
+        cmbSmode.Items.Clear()
+        If blnType Then
+            For i = 0 To intWebExtCnt - 1
+                cmbSmode.Items.Add(strWebExt(i))
+            Next
+            For i = 0 To intMPExtCnt - 1
+                cmbSmode.Items.Add(strMPExt(i))
+            Next
+            cmbSmode.Items.Add("URL")
+            cmbSmode.Items.Add("FAV")
+        Else
+            cmbSmode.Items.AddRange(New Object() {"中間一致", "前方一致", "後方一致", "完全一致", "範囲指定"})
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A type chosen while the key is ﾌｧｲﾙﾀｲﾌﾟ is searched at once. Pictures can be shown as a
+    ''' slideshow and MP3/WMA repeated, so chkRepeat is offered for them.
+    ''' </summary>
+    Private Sub cmbSmode_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSmode.SelectedIndexChanged
+        If cmbSearchKey.Text <> "ﾌｧｲﾙﾀｲﾌﾟ" Or cmbSmode.SelectedIndex < 0 Then Exit Sub
+        Select Case cmbSmode.Text
+            Case "JPG", "JPEG", "PNG", "BMP", "GIF", "MP3", "WMA"
+                chkRepeat.Visible = True
+            Case Else
+                chkRepeat.Checked = False
+                chkRepeat.Visible = False
+        End Select
+        btnSearch_Click(Nothing, Nothing)
+    End Sub
+
 End Class

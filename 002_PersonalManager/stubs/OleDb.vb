@@ -104,7 +104,6 @@ Namespace Global.System.Data.OleDb
         Friend Function ToSqlite() As SqliteCommand
             Dim sql As New Text.StringBuilder
             Dim chrQuote As Char = Nothing
-            Dim intCount As Integer = 0
             Dim i As Integer = 0
             Do While i < CommandText.Length
                 Dim chr As Char = CommandText(i)
@@ -116,8 +115,7 @@ Namespace Global.System.Data.OleDb
                     Do While i + 1 < CommandText.Length AndAlso (Char.IsLetterOrDigit(CommandText(i + 1)) OrElse CommandText(i + 1) = "_"c)
                         i += 1
                     Loop
-                    intCount += 1
-                    sql.Append("?").Append(intCount)
+                    sql.Append("?")
                     i += 1
                     Continue Do
                 End If
@@ -125,8 +123,8 @@ Namespace Global.System.Data.OleDb
                 i += 1
             Loop
             Dim command As New SqliteCommand(sql.ToString(), Connection.Sqlite)
-            For intIndex As Integer = 0 To Parameters.Count - 1
-                command.Parameters.Add(New SqliteParameter("?" & (intIndex + 1), If(Parameters(intIndex).Value, DBNull.Value)))
+            For Each parameter As OleDbParameter In Parameters
+                command.Parameters.Add(New SqliteParameter With {.Value = If(parameter.Value, DBNull.Value)})
             Next
             Return command
         End Function

@@ -1,0 +1,144 @@
+Imports System.Reflection
+Imports System.Threading
+Imports Mono.Data.Sqlite
+
+''' <summary>
+''' Runs a test as the program runs: on a UI thread of its own (so My.Forms gives new forms), with
+''' My Documents in a new folder, and message boxes and file dialogs answered here.
+''' </summary>
+Friend Module Program
+
+    Public Home As String
+    ' What the next message boxes are answered; OK once it is empty.
+    Public ReadOnly Answers As New Queue(Of MsgBoxResult)
+    ' The file or folder dialog that the test expects next, and the file it picks in it.
+    Public Dialog As CommonDialog
+    Public DialogFile As String
+    ' The texts of the message boxes shown.
+    Public ReadOnly Messages As New List(Of String)
+
+    Public Sub RunUI(ByVal body As Action)
+        Home = Path.Combine(Path.GetTempPath(), "pm-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Home)
+        Environment.SetEnvironmentVariable("HOME", Home)
+        strMDBFolder = Home & "\PCmanager"
+        strDBName = strMDBFolder & "\pcmanage.mdb"
+        Answers.Clear()
+        Messages.Clear()
+        Dim failure As Exception = Nothing
+        Dim thread As New Thread(
+            Sub()
+                Dim timer As New Windows.Forms.Timer With {.Interval = 100}
+                AddHandler timer.Tick, AddressOf AnswerDialogs
+                timer.Start()
+                Try
+                    body()
+                Catch ex As Exception
+                    failure = ex
+                End Try
+                timer.Stop()
+            End Sub)
+        thread.SetApartmentState(ApartmentState.STA)
+        thread.Start()
+        thread.Join()
+        If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
+    End Sub
+
+    Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        For Each form As Form In Application.OpenForms
+            Select Case form.GetType().Name
+                Case "MessageBoxForm"
+                    Dim field As FieldInfo = form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    Messages.Add(CStr(field.GetValue(form)))
+                    form.DialogResult = If(Answers.Count > 0, CType(Answers.Dequeue(), DialogResult), DialogResult.OK)
+                    Exit For
+                Case "DialogForm"
+                    ' A file dialog gets the file in DialogFile, as if typed, and its open button; a
+                    ' folder dialog keeps the folder the test gave it.
+                    If TypeOf Dialog Is FileDialog Then
+                        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+                        CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(Dialog), ComboBox).Text = DialogFile
+                        GetType(FileDialog).GetMethod("OnClickOpenSaveButton", flags).Invoke(Dialog, New Object() {Nothing, EventArgs.Empty})
+                    Else
+                        form.DialogResult = DialogResult.OK
+                    End If
+                    Exit For
+            End Select
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Starts the program: the main form, as My.Forms gives it, shown.
+    ''' </summary>
+    Public Function StartProgram() As frmMain
+        Dim main As frmMain = Global.PersonalManager.My.MyProject.Forms.frmMain
+        main.Show()
+        Application.DoEvents()
+        Return main
+    End Function
+
+    ''' <summary>
+    ''' Runs a query on the program's database and gives the first column of each row.
+    ''' </summary>
+    Public Function Query(ByVal sql As String) As List(Of String)
+        Dim rows As New List(Of String)
+        Using cn As New SqliteConnection("Data Source=" & strDBName.Replace("\"c, "/"c))
+            cn.Open()
+            Using cm As New SqliteCommand(sql, cn), rd As SqliteDataReader = cm.ExecuteReader()
+                While rd.Read()
+                    rows.Add(Convert.ToString(rd(0)))
+                End While
+            End Using
+        End Using
+        Return rows
+    End Function
+
+    ''' <summary>
+    ''' A file in the test's folder with the given text, named as Windows names it ("\" between
+    ''' folders), which the program reads with MONO_IOMAP.
+    ''' </summary>
+    Public Function MakeFile(ByVal name As String, Optional ByVal text As String = "content") As String
+        Dim file As String = Path.Combine(Home, name.Replace("\"c, "/"c))
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        IO.File.WriteAllText(file, text)
+        Return Home & "\" & name
+    End Function
+
+    ''' <summary>
+    ''' Stores a record in the program's database.
+    ''' </summary>
+    Public Sub Insert(ByVal id As Integer, ByVal title As String, ByVal type As String, ByVal file As String, Optional ByVal created As String = "2024/01/10")
+        Using cn As New SqliteConnection("Data Source=" & strDBName.Replace("\"c, "/"c))
+            cn.Open()
+            Using cm As New SqliteCommand("INSERT INTO mypc_data (ID, タイトル, タイプ, ファイル名, 登録者, 作成日, 登録日, 説明) VALUES (?, ?, ?, ?, 'tester', ?, ?, '')", cn)
+                cm.Parameters.Add(New SqliteParameter With {.Value = id})
+                cm.Parameters.Add(New SqliteParameter With {.Value = title})
+                cm.Parameters.Add(New SqliteParameter With {.Value = type})
+                cm.Parameters.Add(New SqliteParameter With {.Value = file})
+                cm.Parameters.Add(New SqliteParameter With {.Value = created})
+                cm.Parameters.Add(New SqliteParameter With {.Value = created})
+                cm.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Calls a control's protected On... method, as the control does when the event comes.
+    ''' </summary>
+    Public Sub Raise(ByVal control As Control, ByVal method As String, ByVal e As EventArgs)
+        control.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {e.GetType()}, Nothing).Invoke(control, New Object() {e})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' The titles that the main window's list shows.
+    ''' </summary>
+    Public Function ListedTitles(ByVal main As frmMain) As List(Of String)
+        Dim titles As New List(Of String)
+        For Each row As DataGridViewRow In main.GView1.Rows
+            titles.Add(CStr(row.Cells(1).Value))
+        Next
+        Return titles
+    End Function
+
+End Module
