@@ -37,7 +37,7 @@ Namespace Global.HgCo.WindowsLive.SkyDrive
 
         Friend ReadOnly Property LocalPath As String
             Get
-                Return Path.Combine(SkyDriveWebClient.DriveFolder, PathUrl.Substring(1).Replace("/"c, Path.DirectorySeparatorChar))
+                Return SkyDriveWebClient.Entry(If(Parent Is Nothing, SkyDriveWebClient.DriveFolder, Parent.LocalPath), Name)
             End Get
         End Property
     End Class
@@ -58,7 +58,7 @@ Namespace Global.HgCo.WindowsLive.SkyDrive
 
         Friend ReadOnly Property LocalPath As String
             Get
-                Return Path.Combine(Parent.LocalPath, FullName)
+                Return SkyDriveWebClient.Entry(Parent.LocalPath, FullName)
             End Get
         End Property
     End Class
@@ -71,6 +71,19 @@ Namespace Global.HgCo.WindowsLive.SkyDrive
                 Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "SkyDrive")
             End Get
         End Property
+
+        ''' <summary>
+        ''' The entry of the folder with that name. The drive, like the service, does not tell upper
+        ''' from lower case in names.
+        ''' </summary>
+        Friend Shared Function Entry(ByVal folder As String, ByVal name As String) As String
+            If Directory.Exists(folder) Then
+                For Each strPath As String In Directory.GetFileSystemEntries(folder)
+                    If String.Equals(Path.GetFileName(strPath), name, StringComparison.OrdinalIgnoreCase) Then Return strPath
+                Next
+            End If
+            Return Path.Combine(folder, name)
+        End Function
 
         Public Sub LogOn(ByVal userName As String, ByVal password As String)
         End Sub
@@ -104,7 +117,7 @@ Namespace Global.HgCo.WindowsLive.SkyDrive
         End Function
 
         Public Sub UploadWebFile(ByVal localPath As String, ByVal folder As WebFolderInfo)
-            IO.File.Copy(localPath, Path.Combine(folder.LocalPath, Path.GetFileName(localPath.Replace("\"c, Path.DirectorySeparatorChar))), True)
+            IO.File.Copy(localPath, Entry(folder.LocalPath, Path.GetFileName(localPath.Replace("\"c, Path.DirectorySeparatorChar))), True)
         End Sub
 
         Public Function DownloadWebFile(ByVal file As WebFileInfo) As Stream

@@ -15,8 +15,7 @@ Public Class MainWindowTests
         Insert(1, "memo", "TXT", "/tmp/memo.txt")
         Dim firstHome As String = Home
         RunUI(Sub()
-                  ' The same My Documents as the first start.
-                  Environment.SetEnvironmentVariable("HOME", firstHome)
+                  ' The same data as the first start.
                   strMDBFolder = firstHome & "\PCmanager"
                   strDBName = strMDBFolder & "\pcmanage.mdb"
                   Dim main As frmMain = StartProgram()

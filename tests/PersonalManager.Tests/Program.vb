@@ -4,7 +4,7 @@ Imports Mono.Data.Sqlite
 
 ''' <summary>
 ''' Runs a test as the program runs: on a UI thread of its own (so My.Forms gives new forms), with
-''' My Documents in a new folder, and message boxes and file dialogs answered here.
+''' the program's folder of data in a new folder, and message boxes and file dialogs answered here.
 ''' </summary>
 Friend Module Program
 
@@ -20,7 +20,6 @@ Friend Module Program
     Public Sub RunUI(ByVal body As Action)
         Home = Path.Combine(Path.GetTempPath(), "pm-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(Home)
-        Environment.SetEnvironmentVariable("HOME", Home)
         strMDBFolder = Home & "\PCmanager"
         strDBName = strMDBFolder & "\pcmanage.mdb"
         Answers.Clear()

@@ -1,0 +1,71 @@
+Imports System.Drawing
+Imports System.Reflection
+
+Public Class SkyDrivePanelTests
+
+    ''' <summary>
+    ''' What a drop of the node on the target node of the tree hands its handler.
+    ''' </summary>
+    Private Shared Function DropOn(ByVal tree As TreeView, ByVal target As TreeNode, ByVal dragged As TreeNode) As DragEventArgs
+        target.EnsureVisible()
+        Dim point As Point = tree.PointToScreen(New Point(target.Bounds.X + 2, target.Bounds.Y + 2))
+        Return New DragEventArgs(New DataObject(dragged), 0, point.X, point.Y, DragDropEffects.Copy, DragDropEffects.Copy)
+    End Function
+
+    Private Shared Function Child(ByVal node As TreeNode, ByVal text As String) As TreeNode
+        For Each item As TreeNode In node.Nodes
+            If item.Text = text Then Return item
+        Next
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub ThePanelListsUploadsDownloadsAndDeletesDriveFiles()
+        RunUI(Sub()
+                  Dim main As frmMain = StartProgram()
+                  Dim photo As String = MakeFile("pics\x.jpg", "local")
+                  ' The drive is in My Documents, which tests/run points at a new folder; each test
+                  ' has a root folder of its own there.
+                  strSkyFolder = "Drive" & Guid.NewGuid.ToString("N")
+                  Dim drive As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "SkyDrive", strSkyFolder)
+                  Directory.CreateDirectory(Path.Combine(drive, "PDF"))
+                  File.WriteAllText(Path.Combine(drive, "PDF", "y.pdf"), "drive")
+                  Insert(1, "x", "JPG", photo)
+                  main.chkDisp.Checked = True
+                  Dim skyNode As TreeNode = main.TreeView1.Nodes(1)
+                  Assert.Equal("SkyDrive", skyNode.Text)
+                  main.TreeView1.SelectedNode = skyNode
+                  Dim panel As frmSkyDrive = Global.PersonalManager.My.MyProject.Forms.frmSkyDrive
+                  Application.DoEvents()
+
+                  ' Lists: a folder for each type, with the files in it.
+                  Dim root As TreeNode = panel.SkyTree.Nodes(0)
+                  Assert.Equal(strSkyFolder, root.Text)
+                  Assert.NotNull(Child(Child(root, "PDF"), "y.pdf"))
+                  Dim jpgFolder As TreeNode = Child(root, "JPG")
+                  Assert.Empty(jpgFolder.Nodes)
+
+                  ' Uploads: a record dragged from the main tree.
+                  Dim record As TreeNode = main.TreeView1.Nodes(0).Nodes(0).Nodes(2).Nodes(0)
+                  panel.SkyTree_DragDrop(panel.SkyTree, DropOn(panel.SkyTree, jpgFolder, record))
+                  Dim drivePhoto As String = Path.Combine(drive, "JPG", "x.jpg")
+                  Assert.Equal("local", File.ReadAllText(drivePhoto))
+                  Dim driveNode As TreeNode = Child(Child(panel.SkyTree.Nodes(0), "JPG"), "x.jpg")
+                  Assert.NotNull(driveNode)
+
+                  ' Downloads: the drive's file dragged onto the record of the same name overwrites it.
+                  File.WriteAllText(drivePhoto, "from drive")
+                  Dim handler As MethodInfo = GetType(frmMain).GetMethod("TreeView1_DragDrop", BindingFlags.NonPublic Or BindingFlags.Instance)
+                  handler.Invoke(main, New Object() {main.TreeView1, DropOn(main.TreeView1, record, driveNode)})
+                  Assert.Contains("ダウンロード(上書き保存)を完了しました。", Messages)
+                  Assert.Equal("from drive", File.ReadAllText(Path.Combine(Home, "pics", "x.jpg")))
+
+                  ' Deletes the file chosen in the panel.
+                  panel.SkyTree.SelectedNode = driveNode
+                  panel.ToolStripMenuItem1.PerformClick()
+                  Assert.False(File.Exists(drivePhoto))
+                  Assert.Empty(Child(panel.SkyTree.Nodes(0), "JPG").Nodes)
+              End Sub)
+    End Sub
+
+End Class
