@@ -92,7 +92,7 @@ Partial Public Class frmMain
     ''' order or count must match the code that reads the file. Returns an empty string on success,
     ''' otherwise the exception message.
     ''' </summary>
-    Private Function SaveDBInfo() As String
+    Friend Function SaveDBInfo() As String
 
         Dim streamSave As System.IO.StreamWriter
         Dim strINIFile As String

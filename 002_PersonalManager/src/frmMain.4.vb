@@ -26,7 +26,8 @@ Partial Class frmMain
             strTargetFile = CType(GView1.Rows(vIndex).Cells(3).Value, String)
 
             ''----- ローカルファイルが除去されている場合はエラー 2016.02.18 Add
-            If Not File.Exists(strTargetFile) And InStr(strTargetFile, "http", CompareMethod.Text) = 0 Then
+            ' Only a link has a local file; a file kept in the database is extracted below.
+            If blnSvMode And Not File.Exists(strTargetFile) And InStr(strTargetFile, "http", CompareMethod.Text) = 0 Then
                 MsgBox("ﾌｧｲﾙが見つかりません。" & vbCrLf &
                         "他の位置に移動した場合は、「修正」でﾌｧｲﾙ名を修正してください。", MsgBoxStyle.Exclamation, " Personal Contents Manager")
                 Exit Sub

@@ -83,6 +83,10 @@ Partial Public Class frmMain
         DispDBList()
     End Sub
 
+    Private Sub btnSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetup.Click
+        frmSetup.ShowDialog()
+    End Sub
+
     Private Sub txtFilePath_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFilePath.Enter, txtFilePath.MouseDown, txtTitle.Enter, txtTitle.MouseDown
         CType(sender, TextBox).SelectAll()
     End Sub

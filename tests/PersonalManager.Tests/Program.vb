@@ -14,6 +14,8 @@ Friend Module Program
     ' The file or folder dialog that the test expects next, and the file it picks in it.
     Public Dialog As CommonDialog
     Public DialogFile As String
+    ' What the test does with the next other dialog that opens.
+    Public OnDialog As Action(Of Form)
     ' The texts of the message boxes shown.
     Public ReadOnly Messages As New List(Of String)
 
@@ -23,6 +25,7 @@ Friend Module Program
         strMDBFolder = Home & "\PCmanager"
         strDBName = strMDBFolder & "\pcmanage.mdb"
         Answers.Clear()
+        OnDialog = Nothing
         Messages.Clear()
         Dim failure As Exception = Nothing
         Dim thread As New Thread(
@@ -62,6 +65,13 @@ Friend Module Program
                         form.DialogResult = DialogResult.OK
                     End If
                     Exit For
+                Case Else
+                    If form.Modal AndAlso OnDialog IsNot Nothing Then
+                        Dim action As Action(Of Form) = OnDialog
+                        OnDialog = Nothing
+                        action(form)
+                        Exit For
+                    End If
             End Select
         Next
     End Sub
