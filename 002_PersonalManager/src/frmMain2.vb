@@ -28,8 +28,13 @@ Partial Public Class frmMain
 
             ' Process.Start opens the path or URL through its shell association. WaitForExit
             ' blocks this form until that process ends. When no new process is started, Start
-            ' returns Nothing and the call below throws, which the empty Catch absorbs.
-            p = System.Diagnostics.Process.Start(strTargetFile)
+            ' returns Nothing and the call below throws, which the empty Catch absorbs. Mono's shell
+            ' execute runs no handler for a file, so there the system's opener, xdg-open, is called.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                p = System.Diagnostics.Process.Start("xdg-open", """" & strTargetFile & """")
+            Else
+                p = System.Diagnostics.Process.Start(strTargetFile)
+            End If
             '以下でプロセスの終了を待つ意味
             p.WaitForExit()
 

@@ -15,14 +15,11 @@ Public Class MainWindowTests
         Insert(1, "memo", "TXT", "/tmp/memo.txt")
         Dim firstHome As String = Home
         RunUI(Sub()
-                  ' The same data as the first start.
-                  strMDBFolder = firstHome & "\PCmanager"
-                  strDBName = strMDBFolder & "\pcmanage.mdb"
                   Dim main As frmMain = StartProgram()
                   Assert.Equal(700, main.Width)
                   Assert.Equal({"memo"}, ListedTitles(main))
                   Assert.Equal("[1件]", main.lblCnt.Text)
-              End Sub)
+              End Sub, firstHome)
     End Sub
 
     <Fact>

@@ -19,13 +19,15 @@ Friend Module Program
     ' The texts of the message boxes shown.
     Public ReadOnly Messages As New List(Of String)
 
-    Public Sub RunUI(ByVal body As Action)
-        Home = Path.Combine(Path.GetTempPath(), "pm-" & Guid.NewGuid.ToString("N"))
+    Public Sub RunUI(ByVal body As Action, Optional ByVal dataHome As String = Nothing)
+        ' dataHome: the folder of an earlier start, whose data this start finds.
+        Home = If(dataHome, Path.Combine(Path.GetTempPath(), "pm-" & Guid.NewGuid.ToString("N")))
         Directory.CreateDirectory(Home)
         strMDBFolder = Home & "\PCmanager"
         strDBName = strMDBFolder & "\pcmanage.mdb"
         Answers.Clear()
         OnDialog = Nothing
+        DialogFailure = Nothing
         Messages.Clear()
         Dim failure As Exception = Nothing
         Dim thread As New Thread(
@@ -43,7 +45,20 @@ Friend Module Program
         thread.SetApartmentState(ApartmentState.STA)
         thread.Start()
         thread.Join()
+        If failure Is Nothing Then failure = DialogFailure
         If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
+    End Sub
+
+    ' A failure inside a dialog's action, which closes the dialog and fails the test.
+    Private DialogFailure As Exception
+
+    Private Sub RunAction(ByVal action As Action(Of Form), ByVal form As Form)
+        Try
+            action(form)
+        Catch ex As Exception
+            DialogFailure = ex
+            form.Close()
+        End Try
     End Sub
 
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
@@ -69,7 +84,8 @@ Friend Module Program
                     If form.Modal AndAlso OnDialog IsNot Nothing Then
                         Dim action As Action(Of Form) = OnDialog
                         OnDialog = Nothing
-                        action(form)
+                        ' After this tick, so that the timer ticks on for the boxes the action opens.
+                        form.BeginInvoke(New Action(Sub() RunAction(action, form)))
                         Exit For
                     End If
             End Select
@@ -110,7 +126,7 @@ Friend Module Program
         Dim file As String = Path.Combine(Home, name.Replace("\"c, "/"c))
         Directory.CreateDirectory(Path.GetDirectoryName(file))
         IO.File.WriteAllText(file, text)
-        Return Home & "\" & name
+        Return Home.Replace("/"c, "\"c) & "\" & name
     End Function
 
     ''' <summary>
@@ -134,7 +150,7 @@ Friend Module Program
     ''' <summary>
     ''' Calls a control's protected On... method, as the control does when the event comes.
     ''' </summary>
-    Public Sub Raise(ByVal control As Control, ByVal method As String, ByVal e As EventArgs)
+    Public Sub Raise(ByVal control As Object, ByVal method As String, ByVal e As EventArgs)
         control.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {e.GetType()}, Nothing).Invoke(control, New Object() {e})
         Application.DoEvents()
     End Sub

@@ -25,13 +25,11 @@ Public Class SetupTests
         strPassword = ""
         Dim firstHome As String = Home
         RunUI(Sub()
-                  strMDBFolder = firstHome & "\PCmanager"
-                  strDBName = strMDBFolder & "\pcmanage.mdb"
                   StartProgram()
                   Assert.Equal("MyDrive", strSkyFolder)
                   Assert.Equal("secret", strPassword)
                   Assert.Equal(2, intWebExtCnt)
-              End Sub)
+              End Sub, firstHome)
     End Sub
 
     <Fact>
