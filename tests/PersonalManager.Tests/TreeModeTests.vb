@@ -1,0 +1,49 @@
+Public Class TreeModeTests
+
+    <Fact>
+    Public Sub TheTreeListsRenamesShowsAndFindsRecords()
+        RunUI(Sub()
+                  Dim main As frmMain = StartProgram()
+                  Dim letter As String = MakeFile("t\letter.txt")
+                  Dim paper As String = MakeFile("t\paper.pdf")
+                  Insert(1, "letter", "TXT", letter)
+                  Insert(2, "paper", "PDF", paper)
+                  main.chkDisp.Checked = True
+
+                  ' The records stand under their types.
+                  Dim web As TreeNode = main.TreeView1.Nodes(0).Nodes(0)
+                  Assert.Equal("TXT", web.Nodes(7).Text)
+                  Dim record As TreeNode = web.Nodes(7).Nodes(0)
+                  Assert.StartsWith("[1]---;letter", record.Text)
+                  Assert.StartsWith("[2]---;paper", web.Nodes(5).Nodes(0).Text)
+
+                  ' Selecting a record shows it.
+                  main.TreeView1.SelectedNode = record
+                  Assert.True(Global.PersonalManager.My.MyProject.Forms.frmWeb2.Visible)
+                  Assert.Equal(letter, strTargetFile)
+
+                  ' Renaming it.
+                  main.txtUpTitle.Text = "renamed"
+                  main.btnUpdate.PerformClick()
+                  Assert.Equal({"renamed"}, Query("SELECT タイトル FROM mypc_data WHERE ID = 1"))
+                  Assert.StartsWith("[1]---;renamed", record.Text)
+
+                  ' The node search lists the matches, and the one chosen is shown.
+                  Dim found As New List(Of String)
+                  OnDialog = Sub(form)
+                                 Dim reference As frmReference = CType(form, frmReference)
+                                 For Each row As DataGridViewRow In reference.DView1.Rows
+                                     If Not row.IsNewRow Then found.Add(CStr(row.Cells(1).Value))
+                                 Next
+                                 reference.DView1.CurrentCell = reference.DView1.Rows(0).Cells(1)
+                                 reference.btnDisp.PerformClick()
+                                 reference.btnReturn.PerformClick()
+                             End Sub
+                  main.txtMItem1.Text = "pap"
+                  Raise(main.txtMItem1, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                  Assert.Equal({"paper"}, found)
+                  Assert.Equal(paper, strTargetFile)
+              End Sub)
+    End Sub
+
+End Class
