@@ -63,9 +63,6 @@ Namespace Global.System.Data.OleDb
     End Class
 
     Friend Class OleDbParameter
-        Public ParameterName As String
-        Public OleDbType As OleDbType
-        Public Size As Integer
         Public Value As Object
     End Class
 
@@ -73,13 +70,13 @@ Namespace Global.System.Data.OleDb
         Inherits Collections.Generic.List(Of OleDbParameter)
 
         Public Function AddWithValue(ByVal parameterName As String, ByVal value As Object) As OleDbParameter
-            Dim parameter As New OleDbParameter With {.ParameterName = parameterName, .Value = value}
+            Dim parameter As New OleDbParameter With {.Value = value}
             Add(parameter)
             Return parameter
         End Function
 
         Public Overloads Function Add(ByVal parameterName As String, ByVal dbType As OleDbType, ByVal size As Integer) As OleDbParameter
-            Dim parameter As New OleDbParameter With {.ParameterName = parameterName, .OleDbType = dbType, .Size = size}
+            Dim parameter As New OleDbParameter
             Add(parameter)
             Return parameter
         End Function

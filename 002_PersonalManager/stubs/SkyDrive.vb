@@ -18,14 +18,13 @@ Namespace Global.HgCo.WindowsLive.SkyDrive
     Friend Class WebFolderInfo
         Public Name As String
         Public Parent As WebFolderInfo
-        Public ShareType As WebFolderItemShareType
 
         Public Shared Function CreateRootWebFolderInstance(ByVal name As String, ByVal shareType As WebFolderItemShareType) As WebFolderInfo
-            Return New WebFolderInfo With {.Name = name, .ShareType = shareType}
+            Return New WebFolderInfo With {.Name = name}
         End Function
 
         Public Shared Function CreateSubWebFolderInstance(ByVal name As String, ByVal parent As WebFolderInfo) As WebFolderInfo
-            Return New WebFolderInfo With {.Name = name, .Parent = parent, .ShareType = parent.ShareType}
+            Return New WebFolderInfo With {.Name = name, .Parent = parent}
         End Function
 
         ' The path below the drive: "/<root>/<folder>".
