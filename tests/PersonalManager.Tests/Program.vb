@@ -26,6 +26,7 @@ Friend Module Program
         strMDBFolder = Home & "\PCmanager"
         strDBName = strMDBFolder & "\pcmanage.mdb"
         Answers.Clear()
+        Dialog = Nothing
         OnDialog = Nothing
         DialogFailure = Nothing
         Messages.Clear()
