@@ -65,6 +65,16 @@ Module Module1
     End Function
 
     ''' <summary>
+    ''' Starts what the shell opens for the path or address. Mono's shell execute runs no handler,
+    ''' so under Unix the system's opener, xdg-open, opens vstrUnixTarget when one is given, or the
+    ''' target, with "/" between folders.
+    ''' </summary>
+    Public Function StartShell(ByVal vstrTarget As String, Optional ByVal vstrUnixTarget As String = Nothing) As Process
+        If Environment.OSVersion.Platform <> PlatformID.Unix Then Return Process.Start(vstrTarget)
+        Return Process.Start("xdg-open", """" & Replace(If(vstrUnixTarget, vstrTarget), "\", "/") & """")
+    End Function
+
+    ''' <summary>
     ''' The address in the URL= line of an Internet Shortcut file, or "" when it has none.
     ''' </summary>
     Public Function GetFavoriteURL(ByVal vstrFile As String) As String

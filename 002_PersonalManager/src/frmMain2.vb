@@ -26,15 +26,10 @@ Partial Public Class frmMain
 
             Dim p As System.Diagnostics.Process
 
-            ' Process.Start opens the path or URL through its shell association. WaitForExit
+            ' StartShell opens the path or URL through its shell association. WaitForExit
             ' blocks this form until that process ends. When no new process is started, Start
-            ' returns Nothing and the call below throws, which the empty Catch absorbs. Mono's shell
-            ' execute runs no handler for a file, so there the system's opener, xdg-open, is called.
-            If Environment.OSVersion.Platform = PlatformID.Unix Then
-                p = System.Diagnostics.Process.Start("xdg-open", """" & strTargetFile & """")
-            Else
-                p = System.Diagnostics.Process.Start(strTargetFile)
-            End If
+            ' returns Nothing and the call below throws, which the empty Catch absorbs.
+            p = StartShell(strTargetFile)
             '以下でプロセスの終了を待つ意味
             p.WaitForExit()
 
@@ -800,12 +795,13 @@ Partial Public Class frmMain
 
     Private Sub txtMItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMItem2.Click
 
-        Process.Start("MAILTO:contact@mail.example")
+        StartShell("MAILTO:contact@mail.example")
 
     End Sub
     Private Sub txtMItem3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMItem3.Click
 
-        Process.Start("Explorer.exe")
+        ' Explorer opens My Documents by itself; the opener is given that folder.
+        StartShell("Explorer.exe", Environment.GetFolderPath(Environment.SpecialFolder.Personal))
 
     End Sub
 

@@ -1103,7 +1103,7 @@ Public Class frmWeb2
 
             ' Process.Start returns Nothing when no new process starts, as when an existing
             ' instance takes the file. WaitForExit then throws and the catch ends the handler.
-            myProcess = System.Diagnostics.Process.Start(strTargetFile)
+            myProcess = StartShell(strTargetFile)
             myProcess.WaitForExit()
 
         Catch

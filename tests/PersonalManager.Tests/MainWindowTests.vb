@@ -39,6 +39,18 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub AnAddressRegisteredIsStoredAsAURLOfToday()
+        RunUI(Sub()
+                  Dim main As frmMain = StartProgram()
+                  main.txtFilePath.Text = "https://example.invalid/page"
+                  main.txtTitle.Text = "page"
+                  main.btnResist.PerformClick()
+                  Assert.Contains("登録を完了しました。", Messages)
+                  Assert.Equal({"URL|" & Format(Now, "yyyy/MM/dd")}, Query("SELECT タイプ || '|' || 作成日 FROM mypc_data WHERE ファイル名 = 'https://example.invalid/page'"))
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ShowingAMediaRecordPlaysItsFile()
         RunUI(Sub()
                   Dim main As frmMain = StartProgram()

@@ -149,6 +149,31 @@ Friend Module Program
     End Sub
 
     ''' <summary>
+    ''' Puts an xdg-open first on PATH that records what it was given, for Opened to read.
+    ''' </summary>
+    Public Sub RecordOpener()
+        Dim tools As String = Path.Combine(Home, "tools")
+        Directory.CreateDirectory(tools)
+        File.WriteAllText(Path.Combine(tools, "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s' ""$1"" > '" & Home & "/opening' && mv '" & Home & "/opening' '" & Home & "/opened'" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(tools, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", tools & ":" & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    ''' <summary>
+    ''' What the opener of RecordOpener was last given, waiting for it a while; then forgotten.
+    ''' </summary>
+    Public Function Opened() As String
+        Dim file As String = Path.Combine(Home, "opened")
+        For i As Integer = 1 To 100
+            If IO.File.Exists(file) Then Exit For
+            Thread.Sleep(100)
+        Next
+        Dim text As String = IO.File.ReadAllText(file)
+        IO.File.Delete(file)
+        Return text
+    End Function
+
+    ''' <summary>
     ''' Calls a control's protected On... method, as the control does when the event comes.
     ''' </summary>
     Public Sub Raise(ByVal control As Object, ByVal method As String, ByVal e As EventArgs)

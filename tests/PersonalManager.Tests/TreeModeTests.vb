@@ -46,4 +46,17 @@ Public Class TreeModeTests
               End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TheMenuHandsTheMailAddressAndMyDocumentsToTheOpener()
+        RunUI(Sub()
+                  Dim main As frmMain = StartProgram()
+                  RecordOpener()
+                  main.chkDisp.Checked = True
+                  main.txtMItem2.PerformClick()
+                  Assert.Equal("MAILTO:contact@mail.example", Opened())
+                  main.txtMItem3.PerformClick()
+                  Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.Personal), Opened())
+              End Sub)
+    End Sub
+
 End Class

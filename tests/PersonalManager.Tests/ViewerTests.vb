@@ -83,19 +83,14 @@ Public Class ViewerTests
     <Fact>
     Public Sub AppOpensTheRecordWithTheProgramTheSystemGivesIt()
         RunUI(Sub()
-                  ' xdg-open, which Mono calls to open a file, records what it was given.
-                  Dim tools As String = Path.Combine(Home, "tools")
-                  Dim opened As String = Path.Combine(Home, "opened")
-                  Directory.CreateDirectory(tools)
-                  File.WriteAllText(Path.Combine(tools, "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s' ""$1"" > '" & opened & "'" & vbLf)
-                  Process.Start("chmod", "+x " & Path.Combine(tools, "xdg-open")).WaitForExit()
-                  Environment.SetEnvironmentVariable("PATH", tools & ":" & Environment.GetEnvironmentVariable("PATH"))
+                  RecordOpener()
                   Dim main As frmMain = StartProgram()
                   Dim document As String = MakeFile("d\letter.txt")
                   Insert(1, "letter", "TXT", document)
                   main.btnClear.PerformClick()
                   main.btnApp.PerformClick()
-                  Assert.Equal(document, File.ReadAllText(opened))
+                  ' The opener gets the path with "/" between folders.
+                  Assert.Equal(document.Replace("\"c, "/"c), Opened())
               End Sub)
     End Sub
 
