@@ -596,8 +596,9 @@ Partial Public Class frmMain
                 For Each objTreeNode As TreeNode In GetAllNodes(TreeView1.Nodes)
 
                     ' The match is a case-insensitive substring test on the whole node text, so a
-                    ' keyword can hit any field, not only the title.
-                    If InStr(objTreeNode.Text, txtMItem1.Text, CompareMethod.Text) > 0 Then
+                    ' keyword can hit any field, not only the title. Only record nodes hold fields
+                    ' joined by ";": type and folder nodes are passed over.
+                    If InStr(objTreeNode.Text, txtMItem1.Text, CompareMethod.Text) > 0 And InStr(objTreeNode.Text, ";") > 0 Then
 
                         blnFound = True
                         Dim strNodeText As String = objTreeNode.Text

@@ -47,6 +47,27 @@ Public Class TreeModeTests
     End Sub
 
     <Fact>
+    Public Sub TheNodeSearchForAWordAlsoInATypeNameListsTheRecordsOnly()
+        RunUI(Sub()
+                  Dim main As frmMain = StartProgram()
+                  Insert(1, "notes", "TXT", MakeFile("t\notes.txt"))
+                  main.chkDisp.Checked = True
+                  Dim found As New List(Of String)
+                  OnDialog = Sub(form)
+                                 Dim reference As frmReference = CType(form, frmReference)
+                                 For Each row As DataGridViewRow In reference.DView1.Rows
+                                     If Not row.IsNewRow Then found.Add(CStr(row.Cells(1).Value))
+                                 Next
+                                 reference.btnReturn.PerformClick()
+                             End Sub
+                  main.txtMItem1.Text = "txt"
+                  Raise(main.txtMItem1, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                  Assert.Equal({"notes"}, found)
+                  Assert.Empty(Messages)
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub TheMenuHandsTheMailAddressAndMyDocumentsToTheOpener()
         RunUI(Sub()
                   Dim main As frmMain = StartProgram()
