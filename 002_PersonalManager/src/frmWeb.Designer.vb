@@ -5,6 +5,14 @@ Partial Class frmWeb
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' Mono ends a ShowDialog only on a close that goes through: a dialog disposed while shown
+        ' keeps it running and its owner disabled. Shown as a dialog, the viewer is closed here
+        ' and disposed by ShowDialog once that has returned.
+        If disposing AndAlso Modal Then
+            RemoveHandler FormClosing, AddressOf frmWeb_FormClosing
+            Close()
+            Return
+        End If
         Try
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()

@@ -23,6 +23,14 @@ Public Class frmWeb
         End If
     End Sub
 
+    ''' <summary>
+    ''' Shows the viewer as a dialog, and disposes it when the dialog has ended (see Dispose).
+    ''' </summary>
+    Public Shadows Function ShowDialog() As DialogResult
+        ShowDialog = MyBase.ShowDialog()
+        Dispose()
+    End Function
+
     Public Sub ShowContents()
 
         Dim intP As Integer

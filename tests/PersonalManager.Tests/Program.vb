@@ -44,8 +44,10 @@ Friend Module Program
                 timer.Stop()
             End Sub)
         thread.SetApartmentState(ApartmentState.STA)
+        thread.IsBackground = True
         thread.Start()
-        thread.Join()
+        ' A dialog that never gives its owner back fails the test instead of holding the run.
+        If Not thread.Join(TimeSpan.FromMinutes(1)) Then failure = New TimeoutException("The program did not return within a minute.")
         If failure Is Nothing Then failure = DialogFailure
         If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
     End Sub

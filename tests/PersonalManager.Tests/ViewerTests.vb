@@ -29,6 +29,25 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
+    Public Sub ClosingThePreviewGivesTheMainWindowBack()
+        RunUI(Sub()
+                  Dim main As frmMain = StartProgram()
+                  Insert(1, "kept", "TXT", MakeFile("v\kept.txt"))
+                  main.btnClear.PerformClick()
+                  main.txtFilePath.Text = MakeFile("v\preview.txt")
+                  For i As Integer = 1 To 2
+                      OnDialog = Sub(form) CType(form, frmWeb).btnClose.PerformClick()
+                      main.btnPreview.PerformClick()
+                      Assert.True(main.Enabled)
+                  Next
+                  Assert.Empty(Messages)
+                  Insert(2, "added", "TXT", MakeFile("v\added.txt"))
+                  main.btnClear.PerformClick()
+                  Assert.Equal({"kept", "added"}, ListedTitles(main))
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ABookmarkSavedInABookIsOfferedWhenTheBookIsOpenedAgain()
         RunUI(Sub()
                   Dim main As frmMain = StartProgram()
