@@ -252,7 +252,8 @@ Partial Class frmMain
         Try
             FD1.Filter = "すべてのファイル(*.*)|*.*"
             If FD1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                txtFilePath.Text = FD1.FileName
+                ' The program writes "\" between folders; Mono's dialog gives "/".
+                txtFilePath.Text = Replace(FD1.FileName, "/", "\")
             Else
                 Exit Sub
             End If

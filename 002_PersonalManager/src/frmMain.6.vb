@@ -193,7 +193,7 @@ Partial Public Class frmMain
             Try
 
                 strPattern = "*." & strWebExt(intI)
-                strResult = Directory.GetFiles(strChkFolder, strPattern, SearchOption.AllDirectories)
+                strResult = GetFilesAsOnWindows(strChkFolder, strPattern)
                 Windows.Forms.Application.DoEvents()
 
             Catch ex As Exception
@@ -276,22 +276,22 @@ Partial Public Class frmMain
                 cn2.Open()
                 reader = cm2.ExecuteReader()
 
-                ' On an empty table Max(id) returns DBNull. Assigning that to a Long throws, and
-                ' the catch starts the counter at 0.
+                ' On an empty table Max(id) returns DBNull. Adding to that throws, and the catch
+                ' starts the counter at 1.
                 Try
 
                     While reader.Read()
 
-                        ' lngId starts at the highest existing ID. SaveFileDB_No receives it
-                        ' before each increment, so the n-th saved entry (counting from 0) gets
-                        ' max + n.
-                        lngId = reader(0)
+                        ' lngId starts after the highest existing ID, as in SaveFileDB.
+                        ' SaveFileDB_No receives it before each increment, so the n-th saved
+                        ' entry (counting from 0) gets max + 1 + n.
+                        lngId = reader(0) + 1
 
                     End While
 
                 Catch ex As Exception
 
-                    lngId = 0
+                    lngId = 1
 
                 End Try
 
@@ -304,7 +304,7 @@ Partial Public Class frmMain
                     strKi = Environment.UserName
 
                     If blnFavorite = True Then
-                        strArrFileName = Directory.GetFiles(strFavFolder, "*", SearchOption.AllDirectories)
+                        strArrFileName = GetFilesAsOnWindows(strFavFolder, "*")
 
                         ' Favourites are imported only when their file count differs from the
                         ' cached intFavoriteCnt. With an unchanged count, no favourite entries are
@@ -365,9 +365,9 @@ Partial Public Class frmMain
 
                         arrLst = New ArrayList
                         strPattern = "*." & strWebExt(intI)
-                        ' A three-letter pattern such as "*.htm" also matches longer extensions
-                        ' that start with it, such as ".html".
-                        strArrFileName = Directory.GetFiles(strChkFolder, strPattern, SearchOption.AllDirectories)
+                        ' On Windows a three-letter pattern such as "*.htm" also matches longer
+                        ' extensions that start with it, such as ".html".
+                        strArrFileName = GetFilesAsOnWindows(strChkFolder, strPattern)
                         ' strArrKd is the import date, shared by every file in this batch. strKd
                         ' is each file's own creation date.
                         strArrKd = Format(Now, "yyyy/MM/dd")
@@ -401,12 +401,12 @@ Partial Public Class frmMain
 
                         arrLst = New ArrayList
                         strPattern = "*." & strMPExt(intI)
-                        strArrFileName = Directory.GetFiles(strChkFolder, strPattern, SearchOption.AllDirectories)
+                        strArrFileName = GetFilesAsOnWindows(strChkFolder, strPattern)
                         ' Option Compare Text makes these comparisons case-insensitive, so "mp3"
                         ' and "Mp3" take this branch too.
                         If strMPExt(intI) = "MP3" Or strMPExt(intI) = "WMA" Then
 
-                            strSplitPath = Environment.GetFolderPath(Environment.SpecialFolder.MyMusic)
+                            strSplitPath = Replace(Environment.GetFolderPath(Environment.SpecialFolder.MyMusic), "/", "\")
                             strArrKd = Format(Now, "yyyy/MM/dd")
                             For intJ = 0 To strArrFileName.Length - 1
 
@@ -534,13 +534,13 @@ Partial Public Class frmMain
 
                     While reader.Read()
 
-                        lngId = reader(0)
+                        lngId = reader(0) + 1
 
                     End While
 
                 Catch ex As Exception
 
-                    lngId = 0
+                    lngId = 1
 
                 End Try
 
@@ -554,7 +554,7 @@ Partial Public Class frmMain
 
                     If blnFavorite = True Then
 
-                        strArrFileName = Directory.GetFiles(strFavFolder, "*", SearchOption.AllDirectories)
+                        strArrFileName = GetFilesAsOnWindows(strFavFolder, "*")
 
                         If strArrFileName.Length <> intFavoriteCnt Then
 
@@ -595,7 +595,7 @@ Partial Public Class frmMain
                     arrLst = New ArrayList
 
                     strPattern = "*." & strImportType
-                    strResult = Directory.GetFiles(strChkFolder, strPattern, SearchOption.AllDirectories)
+                    strResult = GetFilesAsOnWindows(strChkFolder, strPattern)
 
                     If strResult.Length > 0 Then
                         intArrInterval = Int(80000 / strResult.Length)
@@ -605,7 +605,7 @@ Partial Public Class frmMain
 
                     If strImportType = "MP3" Or strImportType = "WMA" Then
 
-                        strSplitPath = Environment.GetFolderPath(Environment.SpecialFolder.MyMusic)
+                        strSplitPath = Replace(Environment.GetFolderPath(Environment.SpecialFolder.MyMusic), "/", "\")
                         strArrKd = Format(Now, "yyyy/MM/dd")
 
                         For intI = 0 To strResult.Length - 1
@@ -686,6 +686,22 @@ Partial Public Class frmMain
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' The files of the folder and its subfolders that fit the pattern, as Windows finds them. Mono
+    ''' matches the pattern with case and joins folders with "/", so there each name is matched with
+    ''' Like (without case, by Option Compare Text) and each path given "\" between folders.
+    ''' </summary>
+    Private Function GetFilesAsOnWindows(ByVal folder As String, ByVal searchPattern As String) As String()
+
+        If Environment.OSVersion.Platform <> PlatformID.Unix Then Return Directory.GetFiles(folder, searchPattern, SearchOption.AllDirectories)
+        Dim files As New List(Of String)
+        For Each f As String In Directory.GetFiles(folder, "*", SearchOption.AllDirectories)
+            If Path.GetFileName(f) Like searchPattern Then files.Add(Replace(f, "/", "\"))
+        Next
+        Return files.ToArray()
+
+    End Function
 
     ''' <summary>
     ''' Depth-first walk that appends each folder's matches before descending into its subfolders.

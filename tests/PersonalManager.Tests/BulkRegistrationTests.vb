@@ -9,9 +9,9 @@ Public Class BulkRegistrationTests
                   Dim song As String = MakeFile("bulk\sub\song.MP3")
                   Dim today As String = Format(Now, "yyyy/MM/dd")
 
-                  ' All types, after a reset.
+                  ' All types, after a reset, of a folder picked as Mono gives it ("/" between folders).
                   Dialog = main.FBD1
-                  main.FBD1.SelectedPath = Home.Replace("/"c, "\"c) & "\bulk"
+                  main.FBD1.SelectedPath = Home & "/bulk"
                   main.btnFResist.PerformClick()
                   Assert.Contains("ﾌｧｲﾙ一括登録が完了しました。", Messages)
                   Assert.Equal({"MP3", "PDF"}, Query("SELECT タイプ FROM mypc_data ORDER BY タイプ"))
@@ -19,8 +19,9 @@ Public Class BulkRegistrationTests
                       Dim stored As List(Of String) = Query("SELECT ファイル名 || '|' || タイトル || '|' || 作成日 || '|' || 登録日 FROM mypc_data WHERE ファイル名 LIKE '%" & Path.GetFileName(registered.Replace("\"c, "/"c)) & "'")
                       Assert.Single(stored)
                       Dim fields() As String = stored(0).Split("|"c)
-                      ' The title is the file's name without its type.
-                      Assert.EndsWith(Path.GetFileNameWithoutExtension(registered.Replace("\"c, "/"c)), fields(1))
+                      ' The path has "\" between folders, and the title is the file's name without its type.
+                      Assert.Equal(registered, fields(0))
+                      Assert.Equal(Path.GetFileNameWithoutExtension(registered.Replace("\"c, "/"c)), fields(1))
                       Assert.Equal(Format(File.GetCreationTime(registered.Replace("\"c, "/"c)), "yyyy/MM/dd"), fields(2))
                       Assert.Equal(today, fields(3))
                   Next
@@ -31,12 +32,40 @@ Public Class BulkRegistrationTests
                   blnImportMode = False
                   strImportType = "MP3"
                   blnResetMode = False
-                  main.FBD1.SelectedPath = Home.Replace("/"c, "\"c) & "\more"
+                  main.FBD1.SelectedPath = Home & "/more"
                   main.btnFResist.PerformClick()
                   Assert.Equal({"MP3", "MP3", "PDF"}, Query("SELECT タイプ FROM mypc_data ORDER BY タイプ"))
                   Assert.Equal(1, Query("SELECT ID FROM mypc_data WHERE ファイル名 LIKE '%new.MP3'").Count)
                   ' The list shows the type added.
                   Assert.Equal(2, main.GView1.RowCount)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EveryCaseOfATypeIsFoundNumberedAfterTheOthersAndALowerCaseTypeIsReplaced()
+        RunUI(Sub()
+                  Dim main As frmMain = StartProgram()
+                  Insert(5, "old", "PDF", "\old\old.pdf")
+                  Insert(6, "older", "TXT", "\old\older.txt")
+                  For Each name As String In {"a.TXT", "b.txt", "twice.txt.TXT", "c.jpg", "D.JPG", "sub\e.MP3", "sub\f.mp3", "g.Pdf"}
+                      MakeFile("mixed\" & name)
+                  Next
+                  Dialog = main.FBD1
+                  main.FBD1.SelectedPath = Home & "/mixed"
+
+                  ' All types added: each file once, under an ID of its own after the existing ones.
+                  blnResetMode = False
+                  main.btnFResist.PerformClick()
+                  Assert.Equal({"a", "b", "c", "D", "e", "f", "g", "twice"}, Query("SELECT タイトル FROM mypc_data WHERE ID > 6 ORDER BY タイトル"))
+                  Assert.Equal({"5", "6", "7", "8", "9", "10", "11", "12", "13", "14"}, Query("SELECT ID FROM mypc_data ORDER BY ID"))
+
+                  ' One type reset, written in lower case: that type's records are replaced.
+                  blnImportMode = False
+                  blnResetMode = True
+                  strImportType = "txt"
+                  main.btnFResist.PerformClick()
+                  Assert.Equal({"a", "b", "twice"}, Query("SELECT タイトル FROM mypc_data WHERE タイプ = 'TXT' ORDER BY タイトル"))
+                  Assert.Equal(9, Query("SELECT ID FROM mypc_data").Count)
               End Sub)
     End Sub
 

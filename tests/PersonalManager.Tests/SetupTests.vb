@@ -60,8 +60,9 @@ Public Class SetupTests
                              End Sub
                   main.btnSetup.PerformClick()
                   Dim file As String = MakeFile("pics\stored.txt", "stored bytes")
-                  main.txtFilePath.Text = file
-                  main.txtTitle.Text = "stored"
+                  Dialog = main.FD1
+                  DialogFile = file.Replace("\"c, "/"c)
+                  main.btnRef.PerformClick()
                   main.btnResist.PerformClick()
                   Assert.Equal({"stored.txt"}, Query("SELECT ファイル名 FROM mypc_data"))
                   Assert.Equal({"stored bytes"}, Query("SELECT CAST(Datum AS TEXT) FROM mypc_data"))

@@ -51,12 +51,15 @@ Public Class ViewerTests
     Public Sub ABookmarkSavedInABookIsOfferedWhenTheBookIsOpenedAgain()
         RunUI(Sub()
                   Dim main As frmMain = StartProgram()
-                  main.txtFilePath.Text = MakeFile("book\0000.jpg")
+                  Dialog = main.FD1
+                  DialogFile = MakeFile("book\0000.jpg").Replace("\"c, "/"c)
+                  main.btnRef.PerformClick()
                   MakeFile("book\0001.jpg")
-                  main.txtTitle.Text = "book"
                   OnDialog = Sub(form)
                                  Dim book As frmWeb = CType(form, frmWeb)
+                                 Assert.Equal(main.txtFilePath.Text, strTargetFile)
                                  book.btnNext.PerformClick()
+                                 Assert.Equal(Home.Replace("/"c, "\"c) & "\book\0001.jpg", strTargetFile)
                                  book.btnBookMark.PerformClick()
                                  Answers.Enqueue(MsgBoxResult.Yes)
                                  book.btnClose.PerformClick()
