@@ -187,9 +187,9 @@ Public Class frmWeb
                     btnFast.Visible = False
                     btnRev.Visible = False
                 End If
-                ' With a single row all stepping is disabled. Otherwise Next and Fast turn off on
-                ' the last row, and Prev and Rev turn off on row 0.
-                If frmMain.GView1.RowCount = 1 Then
+                ' With a single row or none (a preview on an empty list) all stepping is disabled.
+                ' Otherwise Next and Fast turn off on the last row, and Prev and Rev turn off on row 0.
+                If frmMain.GView1.RowCount <= 1 Then
                     btnNext.Enabled = False
                     btnPrev.Enabled = False
                     btnFast.Enabled = False

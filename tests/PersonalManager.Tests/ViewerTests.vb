@@ -32,8 +32,7 @@ Public Class ViewerTests
     Public Sub ClosingThePreviewGivesTheMainWindowBack()
         RunUI(Sub()
                   Dim main As frmMain = StartProgram()
-                  Insert(1, "kept", "TXT", MakeFile("v\kept.txt"))
-                  main.btnClear.PerformClick()
+                  ' The list is empty, as on a first start.
                   main.txtFilePath.Text = MakeFile("v\preview.txt")
                   For i As Integer = 1 To 2
                       OnDialog = Sub(form) CType(form, frmWeb).btnClose.PerformClick()
@@ -41,9 +40,9 @@ Public Class ViewerTests
                       Assert.True(main.Enabled)
                   Next
                   Assert.Empty(Messages)
-                  Insert(2, "added", "TXT", MakeFile("v\added.txt"))
+                  Insert(1, "kept", "TXT", MakeFile("v\kept.txt"))
                   main.btnClear.PerformClick()
-                  Assert.Equal({"kept", "added"}, ListedTitles(main))
+                  Assert.Equal({"kept"}, ListedTitles(main))
               End Sub)
     End Sub
 
