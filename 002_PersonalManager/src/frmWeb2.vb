@@ -1101,7 +1101,7 @@ Public Class frmWeb2
 
             Application.DoEvents()
 
-            ' Process.Start returns Nothing when no new process starts, as when an existing
+            ' StartShell returns Nothing when no new process starts, as when an existing
             ' instance takes the file. WaitForExit then throws and the catch ends the handler.
             myProcess = StartShell(strTargetFile)
             myProcess.WaitForExit()

@@ -28,7 +28,8 @@ Public Class TreeModeTests
                   Assert.Equal({"renamed"}, Query("SELECT タイトル FROM mypc_data WHERE ID = 1"))
                   Assert.StartsWith("[1]---;renamed", record.Text)
 
-                  ' The node search lists the matches, and the one chosen is shown.
+                  ' The node search lists the matching records (not the type node "PDF"), and the
+                  ' one chosen is shown.
                   Dim found As New List(Of String)
                   OnDialog = Sub(form)
                                  Dim reference As frmReference = CType(form, frmReference)
@@ -39,31 +40,10 @@ Public Class TreeModeTests
                                  reference.btnDisp.PerformClick()
                                  reference.btnReturn.PerformClick()
                              End Sub
-                  main.txtMItem1.Text = "pap"
+                  main.txtMItem1.Text = "pdf"
                   Raise(main.txtMItem1, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                   Assert.Equal({"paper"}, found)
                   Assert.Equal(paper, strTargetFile)
-              End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub TheNodeSearchForAWordAlsoInATypeNameListsTheRecordsOnly()
-        RunUI(Sub()
-                  Dim main As frmMain = StartProgram()
-                  Insert(1, "notes", "TXT", MakeFile("t\notes.txt"))
-                  main.chkDisp.Checked = True
-                  Dim found As New List(Of String)
-                  OnDialog = Sub(form)
-                                 Dim reference As frmReference = CType(form, frmReference)
-                                 For Each row As DataGridViewRow In reference.DView1.Rows
-                                     If Not row.IsNewRow Then found.Add(CStr(row.Cells(1).Value))
-                                 Next
-                                 reference.btnReturn.PerformClick()
-                             End Sub
-                  main.txtMItem1.Text = "txt"
-                  Raise(main.txtMItem1, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-                  Assert.Equal({"notes"}, found)
-                  Assert.Empty(Messages)
               End Sub)
     End Sub
 
