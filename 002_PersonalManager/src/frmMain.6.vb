@@ -152,6 +152,8 @@ Partial Public Class frmMain
 
         '      Get Path of Favoiutes Folder
         strFavFolder = Environment.GetFolderPath(Environment.SpecialFolder.Favorites)
+        ' Mono has no Favorites folder: take Favorites in the user's profile folder, as on Windows.
+        If strFavFolder = "" Then strFavFolder = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\Favorites"
         blnFirst = False
         txtFirstMSG.Visible = False
         If blnSvMode = False Then

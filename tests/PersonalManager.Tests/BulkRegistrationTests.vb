@@ -69,4 +69,30 @@ Public Class BulkRegistrationTests
               End Sub)
     End Sub
 
+    <Fact>
+    Public Sub WithFavouritesOnTheProfilesFavoritesAreStoredBesideTheFolder()
+        Dim favorites As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Favorites")
+        Directory.CreateDirectory(Path.Combine(favorites, "sub"))
+        File.WriteAllText(Path.Combine(favorites, "News.url"), "[InternetShortcut]" & vbCrLf & "URL=http://news.example.invalid/" & vbCrLf)
+        File.WriteAllText(Path.Combine(favorites, "sub", "Docs.url"), "[InternetShortcut]" & vbCrLf & "URL=http://docs.example.invalid/" & vbCrLf)
+        Try
+            RunUI(Sub()
+                      Dim main As frmMain = StartProgram()
+                      OnDialog = Sub(form)
+                                     CType(form, frmSetup).chkFavorite.Checked = True
+                                     CType(form, frmSetup).btnOK.PerformClick()
+                                 End Sub
+                      main.btnSetup.PerformClick()
+                      MakeFile("files\report.PDF")
+                      Dialog = main.FBD1
+                      main.FBD1.SelectedPath = Home & "/files"
+                      main.btnFResist.PerformClick()
+                      Assert.Equal({"Docs|http://docs.example.invalid/", "News|http://news.example.invalid/"}, Query("SELECT タイトル || '|' || ファイル名 FROM mypc_data WHERE タイプ = 'FAV' ORDER BY タイトル"))
+                      Assert.Equal({"report"}, Query("SELECT タイトル FROM mypc_data WHERE タイプ = 'PDF'"))
+                  End Sub)
+        Finally
+            Directory.Delete(favorites, True)
+        End Try
+    End Sub
+
 End Class
