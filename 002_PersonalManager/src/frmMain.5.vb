@@ -275,7 +275,7 @@ Partial Public Class frmMain
         strMPExt(8) = "IFO"
 
         Me.Width = 650
-        Me.Height = 715
+        Me.Height = GetMainHeight()
         blnImportMode = True
         strImportType = "JPG"
         blnResetMode = True
@@ -358,7 +358,7 @@ Partial Public Class frmMain
                 Me.Height = CInt(strData1(1))
             Else
                 Me.Width = 325
-                Me.Height = 715
+                Me.Height = GetMainHeight()
             End If
             strData1 = Split(strArray(8), ",")     'カンマ単位で
             blnImportMode = CBool(strData1(0))

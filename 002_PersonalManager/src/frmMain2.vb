@@ -82,11 +82,19 @@ Partial Public Class frmMain
 
     End Sub
 
+    ''' <summary>
+    ''' The window's height: 715 as designed at autoscale 6x12, scaled to the autoscale that this
+    ''' machine gives, so that the layout fits (under Mono with a Japanese font, 6x13 gives 775).
+    ''' </summary>
+    Private Function GetMainHeight() As Integer
+        Return 715 * CurrentAutoScaleDimensions.Height / 12
+    End Function
+
     Private Sub frmMain_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
 
-        ' The sizes here must match ReformMain. Height is always 715. Grid mode allows widths of
-        ' 650 or more, while tree mode is held at exactly 325.
-        Me.Height = 715
+        ' The sizes here must match ReformMain. Height is always GetMainHeight(). Grid mode allows
+        ' widths of 650 or more, while tree mode is held at exactly 325.
+        Me.Height = GetMainHeight()
 
         If blnDispMode = True Then
 
@@ -320,8 +328,9 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' False is the narrow tree mode: fixed border, 325x715, entry and search controls hidden,
-    ''' rename box shown. True is the full grid mode: sizable, 650x715, and frmSkyDrive closed.
+    ''' False is the narrow tree mode: fixed border, 325 wide, entry and search controls hidden,
+    ''' rename box shown. True is the full grid mode: sizable, 650 wide, and frmSkyDrive closed.
+    ''' Both are GetMainHeight() high.
     ''' </summary>
     Private Sub ReformMain(ByVal vblnDispMode As Boolean)
 
@@ -370,7 +379,7 @@ Partial Public Class frmMain
             btnApp.Visible = False
             btnSetup.Visible = False
             Me.Width = 325
-            Me.Height = 715
+            Me.Height = GetMainHeight()
             Windows.Forms.Application.DoEvents()
 
         Else
@@ -418,7 +427,7 @@ Partial Public Class frmMain
             btnApp.Visible = True
             btnSetup.Visible = True
             Me.Width = 650
-            Me.Height = 715
+            Me.Height = GetMainHeight()
 
             ' Keeps the wide form's right edge on the primary screen. For example, Left 1500 on a
             ' 1920-wide screen gives 2150 > 1920, so Left becomes 1270.

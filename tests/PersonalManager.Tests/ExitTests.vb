@@ -17,7 +17,7 @@ Public Class ExitTests
         End Using
 
         Dim lines() As String = File.ReadAllLines(Path.Combine(dataHome, "PCmanager", "MCM.ini"))
-        Assert.Equal("700,715", lines(7))
+        Assert.StartsWith("700,", lines(7))
         Assert.Equal("40,222,60,170,100,70,70,120", lines(13))
         Assert.False(Directory.Exists(Path.Combine(GetAppPath(), "Contents")))
         strDBName = dataHome & "\PCmanager\pcmanage.mdb"

@@ -10,13 +10,16 @@ Public Class MainWindowTests
               End Sub)
         Dim ini As String = Path.Combine(Home, "PCmanager", "MCM.ini")
         Dim lines() As String = File.ReadAllLines(ini)
-        lines(7) = "700,715"
+        Dim height As Integer = CInt(lines(7).Split(","c)(1))
+        lines(7) = "700," & height
         File.WriteAllLines(ini, lines)
         Insert(1, "memo", "TXT", "/tmp/memo.txt")
         Dim firstHome As String = Home
         RunUI(Sub()
                   Dim main As frmMain = StartProgram()
                   Assert.Equal(700, main.Width)
+                  ' The saved height comes back as it was, not larger.
+                  Assert.Equal(height, main.Height)
                   Assert.Equal({"memo"}, ListedTitles(main))
                   Assert.Equal("[1件]", main.lblCnt.Text)
               End Sub, firstHome)

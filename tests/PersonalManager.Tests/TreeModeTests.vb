@@ -1,6 +1,20 @@
 Public Class TreeModeTests
 
     <Fact>
+    Public Sub TheTreeModeCheckboxLiesInsideTheWindowInEitherMode()
+        RunUI(Sub()
+                  Dim main As frmMain = StartProgram()
+                  ' Started in grid mode, then switched to tree mode and back.
+                  For Each treeMode As Boolean In {False, True, False}
+                      main.chkDisp.Checked = treeMode
+                      Application.DoEvents()
+                      Dim box As Drawing.Rectangle = main.RectangleToClient(main.chkDisp.RectangleToScreen(main.chkDisp.ClientRectangle))
+                      Assert.True(main.ClientRectangle.Contains(box), treeMode & ": " & box.ToString() & " in " & main.ClientRectangle.ToString())
+                  Next
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub TheTreeListsRenamesShowsAndFindsRecords()
         RunUI(Sub()
                   Dim main As frmMain = StartProgram()
