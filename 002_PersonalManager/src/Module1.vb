@@ -75,6 +75,24 @@ Module Module1
     End Function
 
     ''' <summary>
+    ''' The processes that run this program, this one included: on Windows those of its name.
+    ''' Mono lists every other Mono process under its own name, so under Unix they are this process
+    ''' and those whose command line names the program's file.
+    ''' </summary>
+    Public Function GetProgramProcesses() As Process()
+        If Environment.OSVersion.Platform <> PlatformID.Unix Then Return Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
+        Dim strExe As String = Path.GetFileName(Reflection.Assembly.GetExecutingAssembly().Location)
+        Dim lstProcess As New List(Of Process)
+        For Each p As Process In Process.GetProcesses()
+            Try
+                If p.Id = Process.GetCurrentProcess.Id OrElse Array.Exists(File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(Chr(0)), Function(a) Path.GetFileName(a) = strExe) Then lstProcess.Add(p)
+            Catch ex As IOException
+            End Try
+        Next
+        Return lstProcess.ToArray()
+    End Function
+
+    ''' <summary>
     ''' The address in the URL= line of an Internet Shortcut file, or "" when it has none.
     ''' </summary>
     Public Function GetFavoriteURL(ByVal vstrFile As String) As String

@@ -203,7 +203,7 @@ Partial Public Class frmMain
 
         'プログラムの多重起動を防止する
 
-        If UBound(Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)) > 0 Then
+        If UBound(GetProgramProcesses()) > 0 Then
             MsgBox("すでにプログラムが起動中です。", MsgBoxStyle.Exclamation, " Personal Contents Manager")
             End
         End If

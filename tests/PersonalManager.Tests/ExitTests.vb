@@ -2,19 +2,29 @@ Imports System.Diagnostics
 
 Public Class ExitTests
 
-    <Fact>
-    Public Sub ExitSavesTheWindowAndListRemovesContentsAndCompactsTheDatabase()
-        ' btnEnd ends the process, so the program runs in a process of its own: the runner with
-        ' the test below, My Documents being a new folder.
+    Private Shared Function NewHome() As String
         Dim dataHome As String = Path.Combine(Path.GetTempPath(), "pm-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(dataHome)
+        Return dataHome
+    End Function
+
+    ' Runs the runner with the tests of trait Process=Own in a process of its own, My Documents
+    ' being dataHome; the variable named, set to dataHome, is what makes one of them run.
+    Private Shared Function RunOwnTest(ByVal variable As String, ByVal dataHome As String) As Boolean
         Dim start As New ProcessStartInfo("mono", "--debug xunit.console.exe PersonalManager.Tests.dll -noshadow -trait Process=Own") With {
             .UseShellExecute = False, .WorkingDirectory = GetAppPath()}
         start.EnvironmentVariables("HOME") = dataHome
-        start.EnvironmentVariables("PM_EXIT_HOME") = dataHome
+        start.EnvironmentVariables(variable) = dataHome
         Using program As Process = Process.Start(start)
-            Assert.True(program.WaitForExit(120000))
+            Return program.WaitForExit(120000)
         End Using
+    End Function
+
+    <Fact>
+    Public Sub ExitSavesTheWindowAndListRemovesContentsAndCompactsTheDatabase()
+        ' btnEnd ends the process, so the program runs in a process of its own.
+        Dim dataHome As String = NewHome()
+        Assert.True(RunOwnTest("PM_EXIT_HOME", dataHome))
 
         Dim lines() As String = File.ReadAllLines(Path.Combine(dataHome, "PCmanager", "MCM.ini"))
         Assert.StartsWith("700,", lines(7))
@@ -44,6 +54,38 @@ Public Class ExitTests
                   File.WriteAllText(Path.Combine(GetAppPath(), "Contents", "shown.txt"), "shown")
                   main.btnEnd.PerformClick()
               End Sub, Environment.GetEnvironmentVariable("PM_EXIT_HOME"))
+    End Sub
+
+    <Fact>
+    Public Sub ASecondCopyIsRefusedWhileTheFirstKeepsRunning()
+        Dim dataHome As String = NewHome()
+        ' The first copy, started as the README starts it.
+        Dim start As New ProcessStartInfo("mono", "PersonalManager.exe") With {.UseShellExecute = False, .WorkingDirectory = GetAppPath()}
+        start.EnvironmentVariables("HOME") = dataHome
+        Using first As Process = Process.Start(start)
+            Try
+                For i As Integer = 1 To 300
+                    If File.Exists(Path.Combine(dataHome, "PCmanager", "MCM.ini")) Then Exit For
+                    Threading.Thread.Sleep(100)
+                Next
+                Assert.True(RunOwnTest("PM_SECOND_HOME", dataHome))
+                Assert.Equal({"すでにプログラムが起動中です。"}, File.ReadAllLines(Path.Combine(dataHome, "messages")))
+                Assert.False(first.HasExited)
+            Finally
+                first.Kill()
+                first.WaitForExit()
+            End Try
+        End Using
+    End Sub
+
+    ' Started only by the test above: the second copy, which ends its process.
+    <Fact, Trait("Process", "Own")>
+    Public Sub ASecondCopyInAProcessOfItsOwn()
+        Dim dataHome As String = Environment.GetEnvironmentVariable("PM_SECOND_HOME")
+        If dataHome Is Nothing Then Return
+        ' The program ends the process with End: what it showed is written out as the process exits.
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() File.WriteAllLines(Path.Combine(dataHome, "messages"), Messages)
+        RunUI(Sub() StartProgram(), dataHome)
     End Sub
 
 End Class
