@@ -82,10 +82,11 @@ Module Module1
     Public Function GetProgramProcesses() As Process()
         If Environment.OSVersion.Platform <> PlatformID.Unix Then Return Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
         Dim strExe As String = Path.GetFileName(Reflection.Assembly.GetExecutingAssembly().Location)
+        Dim intSelf As Integer = Process.GetCurrentProcess.Id
         Dim lstProcess As New List(Of Process)
         For Each p As Process In Process.GetProcesses()
             Try
-                If p.Id = Process.GetCurrentProcess.Id OrElse Array.Exists(File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(Chr(0)), Function(a) Path.GetFileName(a) = strExe) Then lstProcess.Add(p)
+                If p.Id = intSelf OrElse Array.Exists(File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(Chr(0)), Function(a) Path.GetFileName(a) = strExe) Then lstProcess.Add(p)
             Catch ex As IOException
             End Try
         Next

@@ -2,12 +2,6 @@ Imports System.Diagnostics
 
 Public Class ExitTests
 
-    Private Shared Function NewHome() As String
-        Dim dataHome As String = Path.Combine(Path.GetTempPath(), "pm-" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(dataHome)
-        Return dataHome
-    End Function
-
     ' Runs the runner with the tests of trait Process=Own in a process of its own, My Documents
     ' being dataHome; the variable named, set to dataHome, is what makes one of them run.
     Private Shared Function RunOwnTest(ByVal variable As String, ByVal dataHome As String) As Boolean

@@ -21,8 +21,7 @@ Friend Module Program
 
     Public Sub RunUI(ByVal body As Action, Optional ByVal dataHome As String = Nothing)
         ' dataHome: the folder of an earlier start, whose data this start finds.
-        Home = If(dataHome, Path.Combine(Path.GetTempPath(), "pm-" & Guid.NewGuid.ToString("N")))
-        Directory.CreateDirectory(Home)
+        Home = If(dataHome, NewHome())
         strMDBFolder = Home & "\PCmanager"
         strDBName = strMDBFolder & "\pcmanage.mdb"
         Answers.Clear()
@@ -51,6 +50,15 @@ Friend Module Program
         If failure Is Nothing Then failure = DialogFailure
         If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
     End Sub
+
+    ''' <summary>
+    ''' A new folder for a start's My Documents.
+    ''' </summary>
+    Public Function NewHome() As String
+        Dim dataHome As String = Path.Combine(Path.GetTempPath(), "pm-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(dataHome)
+        Return dataHome
+    End Function
 
     ' A failure inside a dialog's action, which closes the dialog and fails the test.
     Private DialogFailure As Exception
