@@ -30,9 +30,7 @@ Public Class MainWindowTests
         RunUI(Sub()
                   Dim main As frmMain = StartProgram()
                   Dim file As String = MakeFile("docs\notes.txt")
-                  ' Mono's dialog gives "/" between folders.
-                  Dialog = main.FD1
-                  DialogFile = file.Replace("\"c, "/"c)
+                  PickFile(main.FD1, file)
                   main.btnRef.PerformClick()
                   Assert.Equal("notes", main.txtTitle.Text)
                   main.btnResist.PerformClick()

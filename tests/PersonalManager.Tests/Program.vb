@@ -104,6 +104,18 @@ Friend Module Program
     End Sub
 
     ''' <summary>
+    ''' The file that the program's next file dialog picks, typed as Mono's dialog gives it ("/"
+    ''' between folders). The dialog opens in the test's folder: in a folder of pictures (the
+    ''' program's own holds Pcmanage.jpg) Mono's dialog draws thumbnails on a thread that holds a
+    ''' lock while it waits for the form, and the dialog closing meanwhile waits for that lock.
+    ''' </summary>
+    Public Sub PickFile(ByVal fileDialog As FileDialog, ByVal file As String)
+        Dialog = fileDialog
+        DialogFile = file.Replace("\"c, "/"c)
+        fileDialog.InitialDirectory = Home
+    End Sub
+
+    ''' <summary>
     ''' Starts the program: the main form, as My.Forms gives it, shown.
     ''' </summary>
     Public Function StartProgram() As frmMain

@@ -60,8 +60,7 @@ Public Class SetupTests
                              End Sub
                   main.btnSetup.PerformClick()
                   Dim file As String = MakeFile("pics\stored.txt", "stored bytes")
-                  Dialog = main.FD1
-                  DialogFile = file.Replace("\"c, "/"c)
+                  PickFile(main.FD1, file)
                   main.btnRef.PerformClick()
                   main.btnResist.PerformClick()
                   Assert.Equal({"stored.txt"}, Query("SELECT ファイル名 FROM mypc_data"))

@@ -50,8 +50,7 @@ Public Class ViewerTests
     Public Sub ABookmarkSavedInABookIsOfferedWhenTheBookIsOpenedAgain()
         RunUI(Sub()
                   Dim main As frmMain = StartProgram()
-                  Dialog = main.FD1
-                  DialogFile = MakeFile("book\0000.jpg").Replace("\"c, "/"c)
+                  PickFile(main.FD1, MakeFile("book\0000.jpg"))
                   main.btnRef.PerformClick()
                   MakeFile("book\0001.jpg")
                   OnDialog = Sub(form)
