@@ -77,7 +77,8 @@ Module Module1
     ''' <summary>
     ''' The processes that run this program, this one included: on Windows those of its name.
     ''' Mono lists every other Mono process under its own name, so under Unix they are this process
-    ''' and those whose command line names the program's file.
+    ''' and those where Mono (the command line's first word) runs the program's file (its first
+    ''' word after Mono's options); a wrapper that only names the file is no copy.
     ''' </summary>
     Public Function GetProgramProcesses() As Process()
         If Environment.OSVersion.Platform <> PlatformID.Unix Then Return Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
@@ -86,7 +87,9 @@ Module Module1
         Dim lstProcess As New List(Of Process)
         For Each p As Process In Process.GetProcesses()
             Try
-                If p.Id = intSelf OrElse Array.Exists(File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(Chr(0)), Function(a) Path.GetFileName(a) = strExe) Then lstProcess.Add(p)
+                Dim astrArgs() As String = File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(Chr(0))
+                Dim intFile As Integer = Array.FindIndex(astrArgs, 1, Function(a) Not a.StartsWith("-"))
+                If p.Id = intSelf OrElse (Path.GetFileName(astrArgs(0)).StartsWith("mono") AndAlso intFile > 0 AndAlso Path.GetFileName(astrArgs(intFile)) = strExe) Then lstProcess.Add(p)
             Catch ex As IOException
             End Try
         Next

@@ -72,7 +72,24 @@ Public Class ExitTests
         End Using
     End Sub
 
-    ' Started only by the test above: the second copy, which ends its process.
+    <Fact>
+    Public Sub AProcessThatOnlyNamesTheProgramsFileIsNoCopy()
+        ' A wrapper (timeout, xvfb-run) names the program's file among its arguments, but is no Mono.
+        Dim dataHome As String = NewHome()
+        Using other As Process = Process.Start(New ProcessStartInfo("sh", "-c ""sleep 60"" PersonalManager.exe") With {.UseShellExecute = False})
+            Try
+                Assert.True(RunOwnTest("PM_SECOND_HOME", dataHome))
+                ' It went on past the check to its settings; no message ended it.
+                Assert.True(File.Exists(Path.Combine(dataHome, "PCmanager", "MCM.ini")))
+                Assert.False(File.Exists(Path.Combine(dataHome, "messages")))
+            Finally
+                other.Kill()
+                other.WaitForExit()
+            End Try
+        End Using
+    End Sub
+
+    ' Started only by the two tests above: a second start, which ends its process where refused.
     <Fact, Trait("Process", "Own")>
     Public Sub ASecondCopyInAProcessOfItsOwn()
         Dim dataHome As String = Environment.GetEnvironmentVariable("PM_SECOND_HOME")
