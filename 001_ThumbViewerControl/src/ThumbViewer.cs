@@ -43,6 +43,14 @@ namespace ThumbViewerControl
             {
                 components.Dispose();
             }
+            if (disposing)
+            {
+                foreach (Image img in images)
+                {
+                    img.Dispose();
+                }
+                framePen.Dispose();
+            }
             base.Dispose(disposing);
         }
 
@@ -78,11 +86,11 @@ namespace ThumbViewerControl
             Bitmap floodImage;
             if (img.Width > img.Height)
             {
-                floodImage = new Bitmap(img, baseSize, (baseSize * img.Height) / img.Width);
+                floodImage = new Bitmap(img, baseSize, Math.Max(1, (baseSize * img.Height) / img.Width));
             }
             else
             {
-                floodImage = new Bitmap(img, (baseSize * img.Width) / img.Height, baseSize);
+                floodImage = new Bitmap(img, Math.Max(1, (baseSize * img.Width) / img.Height), baseSize);
             }
 
             images.Add(floodImage);
@@ -192,7 +200,7 @@ namespace ThumbViewerControl
             int x = e.X / gridSize;
             int y = (e.Y - AutoScrollPosition.Y) / gridSize;
             int index = y * cols + x;
-            if (index > images.Count - 1)
+            if (x >= cols || index > images.Count - 1)
             {
                 return;
             }

@@ -251,6 +251,7 @@ Partial Public Class frmMain
                     MsgBox("ファイルサイズが大きすぎます。(100Mbytes以上)" & vbCrLf & _
                            "データベースへの登録はできません。", _
                            MsgBoxStyle.Exclamation, " Personal Contents Manager")
+                    fs.Close()
                     bRet = False
                     Exit Try
                 End If
@@ -287,6 +288,7 @@ Partial Public Class frmMain
                 Dim BinaryParm As OleDbParameter = cmd.Parameters. _
                     Add("@Image", OleDbType.Binary, CInt(fs.Length))
                 BinaryParm.Value = buf
+                br.Close()
                 cmd.Parameters.AddWithValue("@user", If(vstrCreateUser, ""))
                 cn.Open()
                 Try
@@ -294,6 +296,7 @@ Partial Public Class frmMain
                     cmd.ExecuteNonQuery()
                 Catch
                     Cursor.Current = System.Windows.Forms.Cursors.Default
+                    Me.Cursor = System.Windows.Forms.Cursors.Default
                     cn.Close()
                     bRet = False
                     Return bRet
@@ -335,8 +338,8 @@ Partial Public Class frmMain
                     cmx.Parameters.AddWithValue("@name", If(fs, ""))
                     cmx.Parameters.AddWithValue("@user", If(vstrCreateUser, ""))
                     cn.Open()
-                    ' This insert has no inner Try, so a failure here goes to the outer Catch and
-                    ' returns False.
+                    ' This insert has no inner Try, so a failure here goes to the outer Catch, which
+                    ' closes the connection and returns False.
                     cmx.ExecuteNonQuery()
                     cn.Close()
                 End If
@@ -345,6 +348,8 @@ Partial Public Class frmMain
         Catch ex As Exception
             'エラー
             Cursor.Current = System.Windows.Forms.Cursors.Default
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            cn.Close()
             bRet = False
             Exit Try
         End Try
@@ -397,6 +402,7 @@ Partial Public Class frmMain
                     MsgBox("ファイルサイズが大きすぎます。(100Mbytes以上)" & vbCrLf & _
                            "データベースへの登録はできません。", _
                            MsgBoxStyle.Exclamation, " Personal Contents Manager")
+                    fs.Close()
                     bRet = False
                     Exit Try
                 End If
@@ -425,12 +431,14 @@ Partial Public Class frmMain
                 Dim BinaryParm As OleDbParameter = cmd.Parameters. _
                     Add("@Image", OleDbType.Binary, CInt(fs.Length))
                 BinaryParm.Value = buf
+                br.Close()
                 cmd.Parameters.AddWithValue("@user", If(vstrCreateUser, ""))
                 cn.Open()
                 Try
                     cmd.ExecuteNonQuery()
                 Catch
                     Cursor.Current = System.Windows.Forms.Cursors.Default
+                    Me.Cursor = System.Windows.Forms.Cursors.Default
                     cn.Close()
                     bRet = False
                     Return bRet
@@ -475,6 +483,8 @@ Partial Public Class frmMain
         Catch ex As Exception
             'エラー
             Cursor.Current = System.Windows.Forms.Cursors.Default
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            cn.Close()
             bRet = False
             Exit Try
         End Try

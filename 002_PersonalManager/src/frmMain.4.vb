@@ -53,6 +53,7 @@ Partial Class frmMain
                 Loop
             Catch ex As Exception
                 MsgBox("読込みに失敗しました。", MsgBoxStyle.Exclamation, " Personal Contents Manager")
+                cn.Close()
                 Exit Sub
             End Try
             dr3.Close()
@@ -67,6 +68,7 @@ Partial Class frmMain
                         bin = CType(dr4(0), Byte())
                     Loop
                 Catch ex As Exception
+                    cn.Close()
                     strTargetFile = strFile
                     frmWeb.ShowDialog()
                     Exit Sub
@@ -79,20 +81,23 @@ Partial Class frmMain
                         Directory.CreateDirectory(strFolder)
                     End If
                     strTargetFile = GetAppPath() & "\Contents\" & strFile
-                    Dim appStream As New FileStream(strTargetFile, System.IO.FileMode.Create, System.IO.FileAccess.Write)
-                    ' If no row matched, bin is still Nothing and this line throws into the empty
-                    ' Catch, so no viewer opens.
-                    appStream.Write(bin, 0, bin.Length)
-                    appStream.Close()
+                    Using appStream As New FileStream(strTargetFile, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+                        ' If no row matched, bin is still Nothing and this line throws into the
+                        ' Catch, which reports it, so no viewer opens.
+                        appStream.Write(bin, 0, bin.Length)
+                    End Using
                     cmd4.Dispose()
                     cn.Close()
 
                     frmWeb.Show()
 
                 Catch ex As Exception
+                    cn.Close()
+                    MsgBox("読込みに失敗しました。", MsgBoxStyle.Exclamation, " Personal Contents Manager")
                 End Try
                 Exit Sub
             End If
+            cn.Close()
             ''-----
             grpResist.Enabled = False
             ' Both groups are disabled while contents are shown, and this handler never enables
@@ -165,8 +170,9 @@ Partial Class frmMain
             End Try
             '---- Add 2015.11.22 E N D
 
+            ' With no settings file there is nothing to save back, and the program still ends.
             If Not File.Exists(strFile) Then
-                Exit Sub
+                Exit Try
             End If
             vRead = New StreamReader(strFile, True)
             vCnt = 0
@@ -260,10 +266,10 @@ Partial Class frmMain
 
             strTargetTitle = Microsoft.VisualBasic.Right(txtFilePath.Text, Microsoft.VisualBasic.Len(txtFilePath.Text) - InStrRev(txtFilePath.Text, "\"))
             strDelim = Microsoft.VisualBasic.Split(strTargetTitle, ".")
-            ' Takes the part before the last dot. "report.v2.pdf" gives "v2", and "report.pdf"
-            ' gives "report". A name with no dot makes the index -1, which throws into the empty
-            ' Catch and leaves the title and type unchanged.
-            strTxt = strDelim(strDelim.Length - 2)
+            ' Takes the name before the last dot. "report.v2.pdf" gives "report.v2", and
+            ' "report.pdf" gives "report". A name with no dot makes the length -1, which throws
+            ' into the empty Catch and leaves the title and type unchanged.
+            strTxt = Microsoft.VisualBasic.Left(strTargetTitle, Len(strTargetTitle) - Len(strDelim(strDelim.Length - 1)) - 1)
             txtTitle.Text = strTxt
             DTP1.Text = Strings.Format(File.GetCreationTime(FD1.FileName), "yyyy/MM/dd")
             DTP2.Text = Strings.Format(Now, "yyyy/MM/dd")

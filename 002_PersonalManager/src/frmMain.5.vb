@@ -45,19 +45,16 @@ Partial Public Class frmMain
                         lblConSky.Visible = True
                         ' Let the label paint before the download blocks the UI thread.
                         Application.DoEvents()
-                        Dim stmLng As Stream = Sky1.DownloadWebFile(wfiDownload)
-
-                        Dim fstrmWriter As New FileStream(vstrFile, FileMode.Create, FileAccess.Write)
-                        ' This is an 8192-byte buffer. The loop ends when Read returns 0.
-                        Dim bytData(8191) As Byte 'ファイル格納用
-                        Dim intCount As Integer = stmLng.Read(bytData, 0, bytData.Length) 'ストリームから読込
-                        While intCount > 0                 'ダウンロード
-                            fstrmWriter.Write(bytData, 0, intCount)
-                            intCount = stmLng.Read(bytData, 0, bytData.Length)
-                        End While
-
-                        stmLng.Close()
-                        fstrmWriter.Close()
+                        Using stmLng As Stream = Sky1.DownloadWebFile(wfiDownload),
+                            fstrmWriter As New FileStream(vstrFile, FileMode.Create, FileAccess.Write)
+                            ' This is an 8192-byte buffer. The loop ends when Read returns 0.
+                            Dim bytData(8191) As Byte 'ファイル格納用
+                            Dim intCount As Integer = stmLng.Read(bytData, 0, bytData.Length) 'ストリームから読込
+                            While intCount > 0                 'ダウンロード
+                                fstrmWriter.Write(bytData, 0, intCount)
+                                intCount = stmLng.Read(bytData, 0, bytData.Length)
+                            End While
+                        End Using
                         SFD1.Dispose()
                         lblConSky.Visible = False
                         System.Windows.Forms.Cursor.Current = Cursors.Default
@@ -75,16 +72,15 @@ Partial Public Class frmMain
                             Application.DoEvents()
                             Cursor.Current = Cursors.WaitCursor  'マウスカーソルを砂時計にする
 
-                            Dim stmLng As Stream = Sky1.DownloadWebFile(wfiDownload)
-                            Dim fstrmWriter As New FileStream(SFD1.FileName, FileMode.Create, FileAccess.Write)
-                            Dim bytData(8191) As Byte 'ファイル格納用
-                            Dim intCount As Integer = stmLng.Read(bytData, 0, bytData.Length) 'ストリームから読込
-                            While intCount > 0                 'ダウンロード
-                                fstrmWriter.Write(bytData, 0, intCount)
-                                intCount = stmLng.Read(bytData, 0, bytData.Length)
-                            End While
-                            stmLng.Close()
-                            fstrmWriter.Close()
+                            Using stmLng As Stream = Sky1.DownloadWebFile(wfiDownload),
+                                fstrmWriter As New FileStream(SFD1.FileName, FileMode.Create, FileAccess.Write)
+                                Dim bytData(8191) As Byte 'ファイル格納用
+                                Dim intCount As Integer = stmLng.Read(bytData, 0, bytData.Length) 'ストリームから読込
+                                While intCount > 0                 'ダウンロード
+                                    fstrmWriter.Write(bytData, 0, intCount)
+                                    intCount = stmLng.Read(bytData, 0, bytData.Length)
+                                End While
+                            End Using
                             SFD1.Dispose()
                             lblConSky.Visible = False
                             System.Windows.Forms.Cursor.Current = Cursors.Default
@@ -319,6 +315,7 @@ Partial Public Class frmMain
                 If strArray(i) Is Nothing Then Exit Do
                 i += 1
             Loop
+            sr.Close()
             ' Layout of the file: 0 folder, 1 share flag, 2 DB path, 3 user, 4 password, 5 web
             ' types, 6 media types, 7 width,height, 8 import mode,type, 9 reset, 10 save, 11
             ' favourite, 12 type delete,type, 13 grid widths, 14 viewer width,height, 15 display
@@ -384,7 +381,6 @@ Partial Public Class frmMain
             Catch
             End Try
 
-            sr.Close()
             strConn = ("Provider=""Microsoft.Jet.OLEDB.4.0"";Data Source=""" & strDBName & """;")
 
         Catch ex As Exception
@@ -403,10 +399,11 @@ Partial Public Class frmMain
             iStep2 = InStrRev(txtFilePath.Text, "\")
             Dim strFileName As String = Microsoft.VisualBasic.Right(txtFilePath.Text, iStep1 - iStep2)
             strTargetTitle = txtTitle.Text
-            ' The type is set only for URLs. Otherwise it keeps the value from the last tree
-            ' selection.
+            ' A URL is of type URL; a file's type is the extension of its name, in upper case.
             If InStr(strTargetFile, "http://") > 0 Or InStr(strTargetFile, "https://") > 0 Then
                 strTargetType = "URL"
+            Else
+                strTargetType = StrConv(Microsoft.VisualBasic.Right(strFileName, Len(strFileName) - InStrRev(strFileName, ".")), VbStrConv.Uppercase)
             End If
             strWebTitle = "　■Contents Viewer/Player " & strTargetTitle
             ' A path containing "0000.jpg" switches the viewer into e-book mode.
@@ -450,6 +447,8 @@ Partial Public Class frmMain
                 comm.ExecuteNonQuery()
             Catch ex As Exception
                 MsgBox(ex.Message)
+                conn.Close()
+                Exit Sub
             End Try
 
             conn.Close()
@@ -468,6 +467,8 @@ Partial Public Class frmMain
         grpResist.Enabled = True
         btnEdit.Text = "修 正"
         btnDelete.Text = "削 除"
+        ToolTip1.SetToolTip(btnEdit, "ﾌｧｲﾙ情報の属性を修正します")
+        ToolTip1.SetToolTip(btnDelete, "選択したﾌｧｲﾙ情報を削除します")
         GView1.ReadOnly = True
         GView1.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         ' Reselect the row that was being edited after switching back to full-row selection.

@@ -21,7 +21,7 @@ Partial Public Class frmMain
         Dim strKes As String
         Dim strSQL As String
         Dim cm As OleDbCommand
-        Dim ToolTip1 As New ToolTip()
+        Dim ToolTip1 As ToolTip = Me.ToolTip1
         Dim intId As Integer
         Dim intI As Integer
 
@@ -67,14 +67,16 @@ Partial Public Class frmMain
 
             Try
 
-                ' Every row in the grid is written back, not only the edited ones. Each row's
-                ' registration date is reset to today.
+                ' Every row in the grid is written back, not only the edited ones. An edited row's
+                ' registration date is set to today; the others keep theirs.
+                GView1.EndEdit()
+                BindingContext(GView1.DataSource).EndCurrentEdit()
                 For intI = 0 To GView1.Rows.Count - 1
 
                     intId = GView1.Rows(intI).Cells(0).Value
                     strKn = GView1.Rows(intI).Cells(1).Value
                     strKi = GView1.Rows(intI).Cells(4).Value
-                    strKd = Format(Now, "yyyy/MM/dd")
+                    strKd = IIf(CType(GView1.Rows(intI).DataBoundItem, DataRowView).Row.RowState = DataRowState.Modified, Format(Now, "yyyy/MM/dd"), GView1.Rows(intI).Cells(6).Value)
                     ' An empty description cell holds DBNull, which is stored as an empty string.
                     strKes = IIf(IsDBNull(GView1.Rows(intI).Cells(7).Value), "", GView1.Rows(intI).Cells(7).Value)
                     ' OleDb binds "?" placeholders by position, not by name. The parameters below
@@ -104,6 +106,7 @@ Partial Public Class frmMain
 
             Catch ex As Exception
 
+                cn.Close()
                 MsgBox(ex.Message & vbCrLf & "ﾌｧｲﾙ情報の修正に失敗しました。", MsgBoxStyle.Exclamation, " Personal Contents Manager")
 
             End Try
@@ -226,8 +229,7 @@ Partial Public Class frmMain
 
                     Try
 
-                        ' Reset deletes every row. A failure is reported, but the import still
-                        ' goes ahead.
+                        ' Reset deletes every row. A failure is reported, and nothing is imported.
                         cm = New OleDbCommand("DELETE FROM mypc_data", cn)
                         cn.Open()
                         cm.ExecuteNonQuery()
@@ -235,6 +237,8 @@ Partial Public Class frmMain
                     Catch ex As Exception
 
                         MsgBox(ex.Message)
+                        cn.Close()
+                        Exit Sub
 
                     End Try
 
@@ -309,9 +313,9 @@ Partial Public Class frmMain
                         strArrFileName = GetFilesAsOnWindows(strFavFolder, "*")
 
                         ' Favourites are imported only when their file count differs from the
-                        ' cached intFavoriteCnt. With an unchanged count, no favourite entries are
-                        ' added in this run.
-                        If strArrFileName.Length <> intFavoriteCnt Then
+                        ' cached intFavoriteCnt, or after a reset has deleted them. With an
+                        ' unchanged count, no favourite entries are added in an added import.
+                        If strArrFileName.Length <> intFavoriteCnt Or blnResetMode Then
                             intFavoriteCnt = strArrFileName.Length
 
                             If strArrFileName.Length > 0 Then
@@ -401,6 +405,7 @@ Partial Public Class frmMain
 
                     For intI = 0 To intMPExtCnt - 1
 
+                        strKi = Environment.UserName
                         arrLst = New ArrayList
                         strPattern = "*." & strMPExt(intI)
                         strArrFileName = GetFilesAsOnWindows(strChkFolder, strPattern)
@@ -415,8 +420,8 @@ Partial Public Class frmMain
                                 ' Only MP3 and WMA files whose path contains the My Music folder
                                 ' get a registrant taken from the path: the first folder below My
                                 ' Music. For example, "...\Music\Artist\Album\song.mp3" gives
-                                ' "Artist". strKi keeps its last value across files and is only
-                                ' set back to the user name once, before the favourites step.
+                                ' "Artist". Any other file is registered by the user.
+                                strKi = Environment.UserName
                                 If InStr(strArrFileName(intJ), strSplitPath, CompareMethod.Text) > 0 Then
 
                                     strKn = Replace(strArrFileName(intJ), strSplitPath & "\", "", , , CompareMethod.Text)
@@ -495,6 +500,8 @@ Partial Public Class frmMain
 
                     Catch ex As Exception
                         MsgBox(ex.Message)
+                        cn.Close()
+                        Exit Sub
                     End Try
 
                     cn.Close()
@@ -612,8 +619,8 @@ Partial Public Class frmMain
 
                         For intI = 0 To strResult.Length - 1
 
-                            ' Same My Music rule as the import-all branch. strKi carries over
-                            ' between files in the same way.
+                            ' Same My Music rule as the import-all branch.
+                            strKi = Environment.UserName
                             If InStr(strResult(intI), strSplitPath, CompareMethod.Text) > 0 Then
 
                                 strKn = Replace(strResult(intI), strSplitPath & "\", "", , , CompareMethod.Text)

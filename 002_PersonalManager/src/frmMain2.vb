@@ -33,6 +33,9 @@ Partial Public Class frmMain
             '以下でプロセスの終了を待つ意味
             p.WaitForExit()
 
+        Catch ex As System.ComponentModel.Win32Exception
+            ' The path or URL could not be opened, as when the file is missing.
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, " Personal Contents Manager")
         Catch
 
         End Try

@@ -34,6 +34,7 @@ Partial Class frmReference
         '
         'DView1
         '
+        Me.DView1.AllowUserToAddRows = False
         Me.DView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DView1.Location = New System.Drawing.Point(6, 9)
         Me.DView1.MultiSelect = False

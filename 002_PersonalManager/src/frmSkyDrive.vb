@@ -252,8 +252,8 @@ Public Class frmSkyDrive
                 ' ドロップされたデータ (TreeNode) を取得する
                 dragNode = DirectCast(e.Data.GetData("System.Windows.Forms.TreeNode"), TreeNode)
 
-                ' 別の TreeView からドロップされた場合
-                If destNode.TreeView IsNot dragNode.TreeView Then
+                ' 別の TreeView からドロップされた場合 (on a node or on the tree's empty space)
+                If CType(sender, TreeView) IsNot dragNode.TreeView Then
 
                     ' Here the fields come from the node's Text, not its FullPath.
                     arrLF = Split(dragNode.Text, ";")
@@ -274,6 +274,7 @@ Public Class frmSkyDrive
         Catch ex As Exception
 
             frmMain.lblConSky.Visible = False
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, " Personal Contents Manager")
 
         End Try
 
@@ -457,6 +458,8 @@ Public Class frmSkyDrive
 
         Try
 
+            ' The clicked node becomes the selected one, which the menu's delete acts on.
+            SkyTree.SelectedNode = e.Node
             ' Folder and root names have no ".", so only file nodes get the menu.
             If InStr(SkyTree.SelectedNode.Text, ".") = 0 Then
                 Exit Sub

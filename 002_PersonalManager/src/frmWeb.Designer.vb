@@ -361,7 +361,7 @@ Partial Class frmWeb
         'SFD1
         '
         Me.SFD1.DefaultExt = "JPG"
-        Me.SFD1.Filter = "画像ファイル|*.JPG|*.JPEG|*.PNG|すべてのファイル|*.*"
+        Me.SFD1.Filter = "画像ファイル|*.JPG;*.JPEG;*.PNG|すべてのファイル|*.*"
         '
         'frmWeb
         '

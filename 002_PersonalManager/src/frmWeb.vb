@@ -353,7 +353,7 @@ Public Class frmWeb
         Try
             If blnEbook = True Then
                 btnFast.Enabled = True
-                intPage = intPage - 1
+                If intPage > 0 Then intPage = intPage - 1
                 strTargetFile = strEBookPath & "\" & Format(intPage, "0000") & ".jpg"
                 Web1.Navigate(strTargetFile)
                 Me.Text = intPage & "ﾍﾟｰｼﾞ"
@@ -383,7 +383,8 @@ Public Class frmWeb
             If blnEbook = True Then
                 btnRev.Enabled = True
                 ' Jumps ten pages ahead. If that file is missing, it steps back one page at a time
-                ' to the highest page that exists, shows it, and disables the fast button.
+                ' to the highest page that exists, or to page 0, shows it, and disables the fast
+                ' button.
                 intPage = intPage + 10
                 strTargetFile = strEBookPath & "\" & Format(intPage, "0000") & ".jpg"
                 If File.Exists(strTargetFile) Then
@@ -394,7 +395,7 @@ Public Class frmWeb
                         Try
                             intPage = intPage - 1
                             strTargetFile = strEBookPath & "\" & Format(intPage, "0000") & ".jpg"
-                            If File.Exists(strTargetFile) Then
+                            If File.Exists(strTargetFile) Or intPage <= 0 Then
                                 Web1.Navigate(strTargetFile)
                                 Me.Text = intPage & "ﾍﾟｰｼﾞ"
                                 btnFast.Enabled = False
@@ -486,13 +487,13 @@ Public Class frmWeb
         Dim j As Integer
 
         If blnEbook = True Then
-            ' Item 0 is always the add entry, so a count of 1 means there are no favourite pages.
-            If cmbBookMark.Items.Count = 1 Then
-                Exit Sub
+            ' Item 0 is always the add entry, so a count of 1 means there are no favourite pages:
+            ' nothing is asked, and the book's favourites file is cleared.
+            If cmbBookMark.Items.Count > 1 Then
+                ' Yes rewrites the favourites file with the current list, and No deletes it.
+                intF = MsgBox("お気に入りページを保存しますか？" & vbCrLf & vbCrLf & "「はい」･･･お気に入りを保存します。" & vbCrLf & _
+                        "「いいえ」･･･お気に入りをクリアします。", MsgBoxStyle.YesNo + MsgBoxStyle.Question, " Personal Contents Manager")
             End If
-            ' Yes rewrites the favourites file with the current list, and No deletes it.
-            intF = MsgBox("お気に入りページを保存しますか？" & vbCrLf & vbCrLf & "「はい」･･･お気に入りを保存します。" & vbCrLf & _
-                    "「いいえ」･･･お気に入りをクリアします。", MsgBoxStyle.YesNo + MsgBoxStyle.Question, " Personal Contents Manager")
 
             '「ファイル名.mrk」
             strBookMarkFile = Application.StartupPath & "\" _
@@ -583,6 +584,7 @@ Public Class frmWeb
                                 UpDown1.Text = Int(100 * (Web1.Width / objBitMap.Width)) - 2
                             End If
                             If CInt(UpDown1.Text) > 100 Then UpDown1.Text = "100"
+                            objBitMap.Dispose()
 
                             ' Images(0) assumes the page is a single image, and the zoom is
                             ' applied as a CSS zoom style. With no image the index throws and is
@@ -772,9 +774,8 @@ Public Class frmWeb
     End Sub
 
     ''' <summary>
-    ''' This refits the image on every size change, as DocumentCompleted does. It does not check
-    ''' blnImgFix and does not cap at 100, so a resize refits fixed images too and can enlarge small
-    ''' ones.
+    ''' This refits the image on every size change, as DocumentCompleted does: not with the 100%
+    ''' fixed option on, and capped at 100 so small images are never enlarged.
     ''' </summary>
     Private Sub frmWeb_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
 
@@ -788,6 +789,7 @@ Public Class frmWeb
 
                 Select Case strTargetType
                     Case "JPG", "JPEG", "BMP", "PNG", "GIF"
+                        If blnImgFix = True Then Exit Select
                         objBitMap = New Bitmap(strTargetFile)    '「オリジナル」
 
                         dScale = (Web1.Height / Web1.Width)
@@ -797,6 +799,7 @@ Public Class frmWeb
                         Else
                             UpDown1.Text = Int(100 * (Web1.Width / objBitMap.Width)) - 2
                         End If
+                        If CInt(UpDown1.Text) > 100 Then UpDown1.Text = "100"
 
                         Web1.Document.Images(0).Style = "zoom:" & UpDown1.Value & "%"
 
@@ -918,7 +921,8 @@ Public Class frmWeb
 
     ''' <summary>
     ''' The timer is stopped during the step so a slow load cannot queue another tick. It is enabled
-    ''' again afterwards whatever the outcome.
+    ''' again afterwards whatever the outcome, while repeat stays checked and the entry reached is a
+    ''' JPG or JPEG picture, as in DocumentCompleted.
     ''' </summary>
     Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick
         'Timerを停止する
@@ -928,7 +932,7 @@ Public Class frmWeb
         Catch
 
         End Try
-        Timer3.Enabled = True
+        Timer3.Enabled = frmMain.chkRepeat.Checked And (strTargetType = "JPG" Or strTargetType = "JPEG")
     End Sub
 
     Private Sub ChkImgFix_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkImgFix.CheckedChanged
@@ -992,6 +996,7 @@ Public Class frmWeb
 
             'Bitmap オブジェクトの保存
             objBitMap.Save(strFinishFile, System.Drawing.Imaging.ImageFormat.Jpeg)
+            objBitMap.Dispose()
 
             Cursor.Current = Cursors.Default
 

@@ -370,7 +370,7 @@ Partial Class frmWeb2
         'SFD1
         '
         Me.SFD1.DefaultExt = "JPG"
-        Me.SFD1.Filter = "画像ファイル|*.JPG|*.JPEG|*.PNG|すべてのファイル|*.*"
+        Me.SFD1.Filter = "画像ファイル|*.JPG;*.JPEG;*.PNG|すべてのファイル|*.*"
         '
         'frmWeb2
         '

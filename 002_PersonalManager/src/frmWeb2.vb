@@ -298,9 +298,9 @@ Public Class frmWeb2
                 Web1.Navigate(strTargetFile)
                 Me.Text = CStr(intPage) & "ﾍﾟｰｼﾞ"
             Else
-                If intSelectLine < frmMain.TreeView1.Nodes.Count Then
+                If intSelectLine < frmMain.GView1.RowCount - 1 Then
                     intSelectLine += 1
-                    frmMain.TreeView1.SelectedNode = frmMain.TreeView1.Nodes.Item(intSelectLine)
+                    frmMain.GView1.CurrentCell = frmMain.GView1.Rows(intSelectLine).Cells(1)
                     strTargetFile = CStr(frmMain.GView1.Rows(intSelectLine).Cells(3).Value)
                     strTargetType = CStr(frmMain.GView1.Rows(intSelectLine).Cells(2).Value)
                     strTargetTitle = CStr(frmMain.GView1.Rows(intSelectLine).Cells(1).Value)
@@ -332,7 +332,7 @@ Public Class frmWeb2
         Try
             If blnEbook = True Then
                 btnFast.Enabled = True
-                intPage -= 1
+                If intPage > 0 Then intPage -= 1
                 strTargetFile = strEBookPath & "\" & Format(intPage, "0000") & ".jpg"
                 Web1.Navigate(strTargetFile)
                 Me.Text = CStr(intPage) & "ﾍﾟｰｼﾞ"
@@ -371,14 +371,14 @@ Public Class frmWeb2
                     Web1.Navigate(strTargetFile)
                     Me.Text = CStr(intPage) & "ﾍﾟｰｼﾞ"
                 Else
-                    ' Steps back one page at a time until a file exists, then disables btnFast.
-                    ' The loop ends only when a file is found. Example: at page 95 of a book
+                    ' Steps back one page at a time until a file exists, or to page 0, then disables
+                    ' btnFast. Example: at page 95 of a book
                     ' ending at 98, 105 is missing, so 104 down to 99 are tried and 98 opens.
                     Do
                         Try
                             intPage -= 1
                             strTargetFile = strEBookPath & "\" & Format(intPage, "0000") & ".jpg"
-                            If File.Exists(strTargetFile) Then
+                            If File.Exists(strTargetFile) Or intPage <= 0 Then
                                 Web1.Navigate(strTargetFile)
                                 Me.Text = CStr(intPage) & "ﾍﾟｰｼﾞ"
                                 btnFast.Enabled = False
@@ -475,13 +475,12 @@ Public Class frmWeb2
         Dim j As Integer
 
         If blnEbook = True Then
-            ' With only the 追加 entry in the list, the handler returns at once and the form stays
-            ' open.
-            If cmbBookMark.Items.Count = 1 Then Exit Sub
-
-            ans = CInt(MsgBox("お気に入りページを保存しますか？" & vbCrLf & vbCrLf & _
-                          "「はい」･･･お気に入りを保存します。" & vbCrLf & _
-                          "「いいえ」･･･お気に入りをクリアします。", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, " Personal Contents Manager"))
+            ' With only the 追加 entry in the list, nothing is asked, and the book's file is cleared.
+            If cmbBookMark.Items.Count > 1 Then
+                ans = CInt(MsgBox("お気に入りページを保存しますか？" & vbCrLf & vbCrLf & _
+                              "「はい」･･･お気に入りを保存します。" & vbCrLf & _
+                              "「いいえ」･･･お気に入りをクリアします。", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, " Personal Contents Manager"))
+            End If
             ' Must match the name built in SetBookMarkPage exactly, or saved bookmarks are never
             ' found again. Example: the folder "C:\Books\A" becomes "C-Books-A.mrk" in the startup
             ' folder.
@@ -576,6 +575,7 @@ Public Class frmWeb2
                             If CInt(UpDown1.Text) > 100 Then
                                 UpDown1.Text = "100"
                             End If
+                            img.Dispose()
                             ' The picture file is shown as a document whose first image is the
                             ' picture, so zoom is applied as a CSS style on Images(0).
                             Web1.Document.Images(0).Style = "zoom:" & CStr(UpDown1.Value) & "%"
@@ -847,7 +847,7 @@ Public Class frmWeb2
                 i = frmReference.DView1.CurrentRow.Index
                 Select Case i
 
-                    Case Is < frmReference.DView1.RowCount
+                    Case Is < frmReference.DView1.RowCount - 1
                         i += 1
                         frmReference.DView1.CurrentCell = frmReference.DView1.Rows(i).Cells(1)
                         strTargetFile = CStr(frmReference.DView1.Rows(i).Cells(2).Value)
@@ -865,8 +865,8 @@ Public Class frmWeb2
                     Case Else
                         i = 0
                         frmReference.DView1.CurrentCell = frmReference.DView1.Rows(i).Cells(1)
-                        strTargetFile = CStr(frmReference.DView1.Rows(i).Cells(3).Value)
-                        strTargetType = CStr(frmReference.DView1.Rows(i).Cells(2).Value)
+                        strTargetFile = CStr(frmReference.DView1.Rows(i).Cells(2).Value)
+                        strTargetType = CStr(frmReference.DView1.Rows(i).Cells(0).Value)
                         strTargetTitle = CStr(frmReference.DView1.Rows(i).Cells(1).Value)
                         ShowContents()
 
@@ -992,7 +992,8 @@ Public Class frmWeb2
 
     ''' <summary>
     ''' Stopped during the step so a slow load cannot queue another tick, and restarted afterwards
-    ''' even when the step fails. btnNext_Click ignores its arguments, so Nothing is passed.
+    ''' even when the step fails, while repeat stays checked and the entry reached is a JPG or JPEG
+    ''' picture, as in DocumentCompleted. btnNext_Click ignores its arguments, so Nothing is passed.
     ''' </summary>
     Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick
         Try
@@ -1004,7 +1005,7 @@ Public Class frmWeb2
 
         End Try
 
-        Timer3.Enabled = True
+        Timer3.Enabled = frmMain.chkRepeat.Checked And (strTargetType = "JPG" Or strTargetType = "JPEG")
     End Sub
 
     ''' <summary>
@@ -1068,6 +1069,7 @@ Public Class frmWeb2
             g.Dispose()
             ' Always written as JPEG, whatever extension the name has.
             bmp.Save(saveName, System.Drawing.Imaging.ImageFormat.Jpeg)
+            bmp.Dispose()
 
             Cursor.Current = Cursors.Default
         End If

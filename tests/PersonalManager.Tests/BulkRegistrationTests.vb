@@ -89,6 +89,10 @@ Public Class BulkRegistrationTests
                       main.btnFResist.PerformClick()
                       Assert.Equal({"Docs|http://docs.example.invalid/", "News|http://news.example.invalid/"}, Query("SELECT タイトル || '|' || ファイル名 FROM mypc_data WHERE タイプ = 'FAV' ORDER BY タイトル"))
                       Assert.Equal({"report"}, Query("SELECT タイトル FROM mypc_data WHERE タイプ = 'PDF'"))
+                      ' Again, after a reset: the favourites, deleted with the rest, are stored again.
+                      blnResetMode = True
+                      main.btnFResist.PerformClick()
+                      Assert.Equal({"Docs", "News", "report"}, Query("SELECT タイトル FROM mypc_data ORDER BY タイトル"))
                   End Sub)
         Finally
             Directory.Delete(favorites, True)

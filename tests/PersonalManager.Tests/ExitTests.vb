@@ -51,6 +51,26 @@ Public Class ExitTests
     End Sub
 
     <Fact>
+    Public Sub ExitEndsTheProgramAlsoWhenItsSettingsFileIsGone()
+        Dim dataHome As String = NewHome()
+        Assert.True(RunOwnTest("PM_BARE_EXIT_HOME", dataHome))
+        Assert.False(File.Exists(Path.Combine(dataHome, "returned")))
+    End Sub
+
+    ' Started only by the test above: with MCM.ini deleted, the exit confirmed ends the process.
+    <Fact, Trait("Process", "Own")>
+    Public Sub ExitWithoutSettingsInAProcessOfItsOwn()
+        Dim dataHome As String = Environment.GetEnvironmentVariable("PM_BARE_EXIT_HOME")
+        If dataHome Is Nothing Then Return
+        RunUI(Sub()
+                  Dim main As frmMain = StartProgram()
+                  File.Delete(Path.Combine(dataHome, "PCmanager", "MCM.ini"))
+                  main.btnEnd.PerformClick()
+                  File.WriteAllText(Path.Combine(dataHome, "returned"), "")
+              End Sub, dataHome)
+    End Sub
+
+    <Fact>
     Public Sub ASecondCopyIsRefusedWhileTheFirstKeepsRunning()
         Dim dataHome As String = NewHome()
         ' The first copy, started as the README starts it.

@@ -139,12 +139,14 @@ Public Class MainWindowTests
         RunUI(Sub()
                   Dim main As frmMain = StartProgram()
                   Insert(1, "old title", "TXT", "/tmp/1.txt")
+                  Insert(2, "other", "TXT", "/tmp/2.txt")
                   main.btnClear.PerformClick()
                   main.btnEdit.PerformClick()
                   Assert.False(main.GView1.ReadOnly)
                   main.GView1.Rows(0).Cells(1).Value = "new title"
                   main.btnEdit.PerformClick()
-                  Assert.Equal({"new title"}, Query("SELECT タイトル FROM mypc_data WHERE ID = 1"))
+                  ' The edited record is dated today; the other keeps its date.
+                  Assert.Equal({"new title|" & Format(Now, "yyyy/MM/dd"), "other|2024/01/10"}, Query("SELECT タイトル || '|' || 登録日 FROM mypc_data ORDER BY ID"))
                   Assert.True(main.GView1.ReadOnly)
               End Sub)
     End Sub

@@ -31,6 +31,7 @@ Public Class SkyDrivePanelTests
                   Directory.CreateDirectory(Path.Combine(drive, "PDF"))
                   File.WriteAllText(Path.Combine(drive, "PDF", "y.pdf"), "drive")
                   Insert(1, "x", "JPG", photo)
+                  Insert(2, "w", "JPG", MakeFile("pics\w.jpg", "wide"))
                   main.chkDisp.Checked = True
                   Dim skyNode As TreeNode = main.TreeView1.Nodes(1)
                   Assert.Equal("SkyDrive", skyNode.Text)
@@ -52,6 +53,15 @@ Public Class SkyDrivePanelTests
                   Assert.Equal("local", File.ReadAllText(drivePhoto))
                   Dim driveNode As TreeNode = Child(Child(panel.SkyTree.Nodes(0), "JPG"), "x.jpg")
                   Assert.NotNull(driveNode)
+                  ' Also when dropped on the tree's empty space below its nodes.
+                  Dim lastNode As TreeNode = panel.SkyTree.Nodes(0).LastNode
+                  Dim below As Point = New Point(5, lastNode.Bounds.Bottom + 5)
+                  Assert.Null(panel.SkyTree.GetNodeAt(below))
+                  below = panel.SkyTree.PointToScreen(below)
+                  Dim second As TreeNode = main.TreeView1.Nodes(0).Nodes(0).Nodes(2).Nodes(1)
+                  panel.SkyTree_DragDrop(panel.SkyTree, New DragEventArgs(New DataObject(second), 0, below.X, below.Y, DragDropEffects.Copy, DragDropEffects.Copy))
+                  Assert.Equal("wide", File.ReadAllText(Path.Combine(drive, "JPG", "w.jpg")))
+                  driveNode = Child(Child(panel.SkyTree.Nodes(0), "JPG"), "x.jpg")
 
                   ' Downloads: the drive's file dragged onto the record of the same name overwrites it.
                   File.WriteAllText(drivePhoto, "from drive")
@@ -60,11 +70,12 @@ Public Class SkyDrivePanelTests
                   Assert.Contains("ダウンロード(上書き保存)を完了しました。", Messages)
                   Assert.Equal("from drive", File.ReadAllText(Path.Combine(Home, "pics", "x.jpg")))
 
-                  ' Deletes the file chosen in the panel.
-                  panel.SkyTree.SelectedNode = driveNode
+                  ' Deletes the file right-clicked in the panel, whichever node was selected before.
+                  panel.SkyTree.SelectedNode = panel.SkyTree.Nodes(0)
+                  Raise(panel.SkyTree, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(driveNode, MouseButtons.Right, 1, 0, 0))
                   panel.ToolStripMenuItem1.PerformClick()
                   Assert.False(File.Exists(drivePhoto))
-                  Assert.Empty(Child(panel.SkyTree.Nodes(0), "JPG").Nodes)
+                  Assert.Null(Child(Child(panel.SkyTree.Nodes(0), "JPG"), "x.jpg"))
               End Sub)
     End Sub
 

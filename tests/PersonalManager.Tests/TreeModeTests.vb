@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 Public Class TreeModeTests
 
     <Fact>
@@ -22,6 +24,7 @@ Public Class TreeModeTests
                   Dim paper As String = MakeFile("t\paper.pdf")
                   Insert(1, "letter", "TXT", letter)
                   Insert(2, "paper", "PDF", paper)
+                  main.btnClear.PerformClick()
                   main.chkDisp.Checked = True
 
                   ' The records stand under their types.
@@ -33,8 +36,20 @@ Public Class TreeModeTests
 
                   ' Selecting a record shows it.
                   main.TreeView1.SelectedNode = record
-                  Assert.True(Global.PersonalManager.My.MyProject.Forms.frmWeb2.Visible)
+                  Dim viewer As frmWeb2 = Global.PersonalManager.My.MyProject.Forms.frmWeb2
+                  Assert.True(viewer.Visible)
                   Assert.Equal(letter, strTargetFile)
+
+                  ' The slideshow's step shows the list's next record, and after the last the first;
+                  ' with repeat off, it takes no further step.
+                  intSelectLine = 0
+                  Dim slideshowStep As MethodInfo = GetType(frmWeb2).GetMethod("Timer3_Tick", BindingFlags.NonPublic Or BindingFlags.Instance)
+                  slideshowStep.Invoke(viewer, New Object() {Nothing, EventArgs.Empty})
+                  Assert.Equal(paper, strTargetFile)
+                  slideshowStep.Invoke(viewer, New Object() {Nothing, EventArgs.Empty})
+                  Assert.Equal(letter, strTargetFile)
+                  Assert.False(viewer.Timer3.Enabled)
+                  main.TreeView1.SelectedNode = record
 
                   ' Renaming it.
                   main.txtUpTitle.Text = "renamed"
@@ -58,6 +73,41 @@ Public Class TreeModeTests
                   Raise(main.txtMItem1, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                   Assert.Equal({"paper"}, found)
                   Assert.Equal(paper, strTargetFile)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RepeatPlaysTheFoundSongsInTurnAndAfterTheLastTheFirst()
+        RunUI(Sub()
+                  Dim main As frmMain = StartProgram()
+                  Dim first As String = MakeFile("s\song1.mp3")
+                  Dim last As String = MakeFile("s\song2.mp3")
+                  Insert(1, "song1", "MP3", first)
+                  Insert(2, "song2", "MP3", last)
+                  main.chkDisp.Checked = True
+                  Dim viewer As frmWeb2 = Global.PersonalManager.My.MyProject.Forms.frmWeb2
+                  Dim played As New List(Of String)
+                  OnDialog = Sub(form)
+                                 Dim reference As frmReference = CType(form, frmReference)
+                                 reference.DView1.CurrentCell = reference.DView1.Rows(0).Cells(1)
+                                 reference.btnDisp.PerformClick()
+                                 reference.chkRepeat.Checked = True
+                                 ' Each song stopped, the player goes on to the next one.
+                                 For i As Integer = 1 To 2
+                                     viewer.WMP1.Ctlcontrols.stop()
+                                     Dim playing As String = viewer.WMP1.URL
+                                     For wait As Integer = 1 To 50
+                                         If viewer.WMP1.URL <> playing Then Exit For
+                                         Threading.Thread.Sleep(100)
+                                         Application.DoEvents()
+                                     Next
+                                     played.Add(viewer.WMP1.URL)
+                                 Next
+                                 reference.btnReturn.PerformClick()
+                             End Sub
+                  main.txtMItem1.Text = "song"
+                  Raise(main.txtMItem1, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                  Assert.Equal({last, first}, played)
               End Sub)
     End Sub
 

@@ -75,6 +75,17 @@ Public Class ViewerTests
                              End Sub
                   main.btnPreview.PerformClick()
                   Assert.Equal({"追加", "1"}, pages)
+                  ' A book whose pages are numbered otherwise: ten pages ahead are missing, and the
+                  ' step back stops at page 0. With no bookmarks, Close closes the book.
+                  main.txtFilePath.Text = MakeFile("pages\page0000.jpg")
+                  OnDialog = Sub(form)
+                                 Dim book As frmWeb = CType(form, frmWeb)
+                                 book.btnFast.PerformClick()
+                                 Assert.Equal("0ﾍﾟｰｼﾞ", book.Text)
+                                 book.btnClose.PerformClick()
+                             End Sub
+                  main.btnPreview.PerformClick()
+                  Assert.True(main.Enabled)
               End Sub)
     End Sub
 
