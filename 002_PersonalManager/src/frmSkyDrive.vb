@@ -274,7 +274,6 @@ Public Class frmSkyDrive
         Catch ex As Exception
 
             frmMain.lblConSky.Visible = False
-            MsgBox(ex.Message, MsgBoxStyle.Exclamation, " Personal Contents Manager")
 
         End Try
 
