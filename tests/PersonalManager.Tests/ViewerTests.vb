@@ -76,7 +76,8 @@ Public Class ViewerTests
                   main.btnPreview.PerformClick()
                   Assert.Equal({"追加", "1"}, pages)
                   ' A book whose pages are numbered otherwise: ten pages ahead are missing, and the
-                  ' step back stops at page 0. With no bookmarks, Close closes the book.
+                  ' step back stops at page 0. Closed with no bookmarks, it leaves no preview behind:
+                  ' a record shown next has its step buttons.
                   main.txtFilePath.Text = MakeFile("pages\page0000.jpg")
                   OnDialog = Sub(form)
                                  Dim book As frmWeb = CType(form, frmWeb)
@@ -85,7 +86,10 @@ Public Class ViewerTests
                                  book.btnClose.PerformClick()
                              End Sub
                   main.btnPreview.PerformClick()
-                  Assert.True(main.Enabled)
+                  Insert(1, "page", "TXT", MakeFile("pages\page.txt"))
+                  main.btnClear.PerformClick()
+                  main.btnDisp.PerformClick()
+                  Assert.True(Global.PersonalManager.My.MyProject.Forms.frmWeb.btnNext.Visible)
               End Sub)
     End Sub
 
