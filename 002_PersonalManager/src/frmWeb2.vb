@@ -372,8 +372,8 @@ Public Class frmWeb2
                     Me.Text = CStr(intPage) & "ﾍﾟｰｼﾞ"
                 Else
                     ' Steps back one page at a time until a file exists, or to page 0, then disables
-                    ' btnFast. Example: at page 95 of a book
-                    ' ending at 98, 105 is missing, so 104 down to 99 are tried and 98 opens.
+                    ' btnFast. Example: at page 95 of a book ending at 98, 105 is missing, so 104
+                    ' down to 99 are tried and 98 opens.
                     Do
                         Try
                             intPage -= 1
