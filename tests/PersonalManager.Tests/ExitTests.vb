@@ -54,6 +54,9 @@ Public Class ExitTests
     Public Sub ExitEndsTheProgramAlsoWhenItsSettingsFileIsGone()
         Dim dataHome As String = NewHome()
         Assert.True(RunOwnTest("PM_BARE_EXIT_HOME", dataHome))
+        ' It started and lost its settings, and then ended in btnEnd, not returning from it.
+        Assert.True(File.Exists(Path.Combine(dataHome, "PCmanager", "pcmanage.mdb")))
+        Assert.False(File.Exists(Path.Combine(dataHome, "PCmanager", "MCM.ini")))
         Assert.False(File.Exists(Path.Combine(dataHome, "returned")))
     End Sub
 
