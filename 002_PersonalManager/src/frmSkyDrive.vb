@@ -252,8 +252,9 @@ Public Class frmSkyDrive
                 ' ドロップされたデータ (TreeNode) を取得する
                 dragNode = DirectCast(e.Data.GetData("System.Windows.Forms.TreeNode"), TreeNode)
 
-                ' 別の TreeView からドロップされた場合 (on a node or on the tree's empty space)
-                If CType(sender, TreeView) IsNot dragNode.TreeView Then
+                ' 別の TreeView からドロップされた場合. A drop on the tree's empty space has no node;
+                ' a node of this tree never gets here, as its path has no ";"-separated fields.
+                If destNode Is Nothing OrElse destNode.TreeView IsNot dragNode.TreeView Then
 
                     ' Here the fields come from the node's Text, not its FullPath.
                     arrLF = Split(dragNode.Text, ";")
