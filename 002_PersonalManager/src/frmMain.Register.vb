@@ -5,10 +5,6 @@ Imports System.Data.OleDb
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region " Windows フォーム デザイナで生成されたコード "
-
-#End Region
-
     Private Sub btnResist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResist.Click
 
         Dim lngChk As Integer       '登録確認メッセージ返却値
