@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Imports HgCo.WindowsLive.SkyDriveWebClient
+Imports HgCo.WindowsLive.SkyDrive
 Imports System.Runtime.InteropServices
 
 

@@ -15,7 +15,7 @@ Partial Public Class frmMain
         Dim tmpNode As New TreeNode
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         ' 600000 ms is ten minutes, for large downloads.
-        Sky1.Timeout = 600000      'SkyDiveのタイムアウト警告を回避
+        Sky1.Timeout = 600000      'SkyDriveのタイムアウト警告を回避
 
         Try
             ' SkyDriveへのログオン
@@ -179,7 +179,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strIniFile As String = strMDBFolder & "\" & "MCM.ini"
         Dim blnCheck As Boolean                'チェック結果
 
