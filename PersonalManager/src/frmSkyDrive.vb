@@ -41,8 +41,7 @@ Public Class frmSkyDrive
         Dim nodFile As TreeNode
         Dim i As Integer
         Dim k As Integer
-        Dim j As Integer
-        Dim flvl As Boolean = True
+        Dim blnResult As Boolean = True
 
         ' The wait cursor is set again after each DoEvents below, because processing messages can
         ' put the default cursor back.
@@ -159,7 +158,7 @@ Public Class frmSkyDrive
 
         Catch ex As Exception
 
-            flvl = False
+            blnResult = False
 
             SkyTree.ExpandAll()
 
@@ -172,13 +171,13 @@ Public Class frmSkyDrive
 
         Sky = Nothing
 
-        Return flvl
+        Return blnResult
 
     End Function
 
     Sub SkyTree_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles SkyTree.DragDrop
 
-        Dim drvlc As Integer
+        Dim intAnswer As Integer
         Dim dragNode As TreeNode
         Dim strLF As String
         Dim arrLF() As String
@@ -219,24 +218,23 @@ Public Class frmSkyDrive
                 strLF = Microsoft.VisualBasic.Right(arrLF(2), Len(arrLF(2)) - InStrRev(arrLF(2), "\"))
 
                 ' Every node is compared, including the root and folder nodes. Each match asks
-                ' once, and answering No (7) cancels the upload.
+                ' once, and answering No cancels the upload.
                 For Each oNode In GetAllNodes(SkyTree.Nodes)
                     If oNode.text = strLF Then
-                        drvlc = MsgBox("SkyDrive上に同一ファイルが存在します。" & vbCrLf & _
+                        intAnswer = MsgBox("SkyDrive上に同一ファイルが存在します。" & vbCrLf & _
                                        "上書き保存してよろしいですか？", MsgBoxStyle.Question + MsgBoxStyle.YesNo, " Personal Contents Manager")
 
-                        If drvlc = 7 Then
+                        If intAnswer = MsgBoxResult.No Then
                             Exit Sub
                         End If
 
                     End If
                 Next
 
-                drvlc = MsgBox("[" & strLF & "] をアップロードしますか？" & vbCrLf & _
+                intAnswer = MsgBox("[" & strLF & "] をアップロードしますか？" & vbCrLf & _
                                "　　（※自動的にタイプ別に振り分けられます。）", MsgBoxStyle.Question + MsgBoxStyle.OkCancel, " Personal Contents Manager")
 
-                ' 2 is Cancel.
-                If drvlc = 2 Then
+                If intAnswer = MsgBoxResult.Cancel Then
                     Exit Sub
                 End If
 
@@ -482,7 +480,7 @@ Public Class frmSkyDrive
     ''' </summary>
     Private Sub ToolStripMenuItem1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
 
-        Dim drvlc As Integer
+        Dim intAnswer As Integer
         Dim aRootWebFolder As WebFolderInfo
         Dim arrWebFolder() As WebFolderInfo
         Dim arrWebFile() As WebFileInfo
@@ -501,11 +499,10 @@ Public Class frmSkyDrive
                 Exit Sub
             End If
 
-            drvlc = MsgBox("ファイル: [" & SkyTree.SelectedNode.Text & "] を削除します。" & vbCrLf & _
+            intAnswer = MsgBox("ファイル: [" & SkyTree.SelectedNode.Text & "] を削除します。" & vbCrLf & _
                            "よろしいですか？", MsgBoxStyle.Question + MsgBoxStyle.OkCancel, " Personal Contents Manager")
 
-            ' 2 is Cancel.
-            If drvlc = 2 Then
+            If intAnswer = MsgBoxResult.Cancel Then
                 Exit Sub
             End If
 
