@@ -525,8 +525,8 @@ Partial Public Class frmMain
 
         Try
 
-            ' Key code 13 is Enter, which commits the rename.
-            If e.KeyCode = 13 Then btnUpdate_Click(Nothing, Nothing)
+            ' Enter commits the rename.
+            If e.KeyCode = Keys.Enter Then btnUpdate_Click(Nothing, Nothing)
 
         Catch
 
@@ -586,20 +586,20 @@ Partial Public Class frmMain
         Dim blnFound As Boolean = False
         Dim blnNext As Boolean
 
-        dt_Temp.Columns.Add("タイプ", System.Type.GetType("System.String"))
-        dt_Temp.Columns.Add("タイトル", System.Type.GetType("System.String"))
-        dt_Temp.Columns.Add("ファイル名", System.Type.GetType("System.String"))
-        dt_Temp.Columns.Add("登録者", System.Type.GetType("System.String"))
-        dt_Temp.Columns.Add("作成日", System.Type.GetType("System.String"))
-        dt_Temp.Columns.Add("登録日", System.Type.GetType("System.String"))
-        dt_Temp.Columns.Add("説明", System.Type.GetType("System.String"))
+        dt_Temp.Columns.Add("タイプ", GetType(String))
+        dt_Temp.Columns.Add("タイトル", GetType(String))
+        dt_Temp.Columns.Add("ファイル名", GetType(String))
+        dt_Temp.Columns.Add("登録者", GetType(String))
+        dt_Temp.Columns.Add("作成日", GetType(String))
+        dt_Temp.Columns.Add("登録日", GetType(String))
+        dt_Temp.Columns.Add("説明", GetType(String))
 
         Dim i As Integer
 
         Try
 
 
-            If e.KeyCode = 13 Then
+            If e.KeyCode = Keys.Enter Then
 
                 CMS1.Close()
 
@@ -638,12 +638,12 @@ Partial Public Class frmMain
 
                         Select Case i
 
-                            Case 2 'キャンセル
+                            Case MsgBoxResult.Cancel
 
                                 txtItem1.Text = ""
                                 Exit For
 
-                            Case 6 'はい
+                            Case MsgBoxResult.Yes
 
                                 TreeView1.SelectedNode = objTreeNode
                                 TreeView1.Focus()
@@ -688,12 +688,12 @@ Partial Public Class frmMain
 
     Private Sub txtMItemX_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
 
-        Dim intShoWer As Integer
+        Dim intAnswer As Integer
         Dim blnFound As Boolean
 
         Try
 
-            If e.KeyCode = 13 Then
+            If e.KeyCode = Keys.Enter Then
 
                 CMS1.Close()
 
@@ -708,29 +708,29 @@ Partial Public Class frmMain
                         Dim strPrevInfo As String
 
                         strPrevInfo = _
-                        "<<検索結果>>" & Chr(13) & Chr(10) & "　【タイトル】：　" & Replace(aryItem(0), "---", "") & Trim(aryItem(1)) & _
-                        Chr(13) & Chr(10) & "　【ファイル】：　" & aryItem(2) & _
-                        Chr(13) & Chr(10) & "　【作成者】：　" & aryItem(3) & _
-                        Chr(13) & Chr(10) & "　【作成日】：　" & aryItem(4) & _
-                        Chr(13) & Chr(10) & "　【登録日】：　" & aryItem(5)
+                        "<<検索結果>>" & vbCrLf & "　【タイトル】：　" & Replace(aryItem(0), "---", "") & Trim(aryItem(1)) & _
+                        vbCrLf & "　【ファイル】：　" & aryItem(2) & _
+                        vbCrLf & "　【作成者】：　" & aryItem(3) & _
+                        vbCrLf & "　【作成日】：　" & aryItem(4) & _
+                        vbCrLf & "　【登録日】：　" & aryItem(5)
 
                         If aryItem(6) <> "" Then
 
-                            strPrevInfo = strPrevInfo & Chr(13) & Chr(10) & "　【説　明】：　" & aryItem(6)
+                            strPrevInfo = strPrevInfo & vbCrLf & "　【説　明】：　" & aryItem(6)
 
                         End If
 
-                        intShoWer = MsgBox(strPrevInfo & Chr(13) & Chr(10) & "　　　　　　　　　　　　　... でよろしいですか？   【いいえ】で次の候補を検索します。", _
-                                           MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, " Personal Contents Manager")
+                        intAnswer = MsgBox(strPrevInfo & vbCrLf & "　　　　　　　　　　　　　... でよろしいですか？   【いいえ】で次の候補を検索します。", _
+                                           MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, " Personal Contents Manager")
 
-                        Select Case intShoWer
+                        Select Case intAnswer
 
-                            Case 2 'キャンセル
+                            Case MsgBoxResult.Cancel
 
                                 txtItem1.Text = ""
                                 Exit For
 
-                            Case 6 'はい
+                            Case MsgBoxResult.Yes
 
                                 TreeView1.SelectedNode = objTreeNode
                                 TreeView1.Focus()
