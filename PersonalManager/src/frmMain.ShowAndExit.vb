@@ -139,7 +139,7 @@ Partial Class frmMain
 
         Dim strFolder As String
         Dim strFile2 As String
-        Dim strVv As String = ""
+        Dim strWidths As String = ""
 
         Application.DoEvents()
         vRet = MsgBox("PCManagerを終了します。" & vbCrLf &
@@ -160,13 +160,13 @@ Partial Class frmMain
                 ' Builds a comma list of the widths of columns 0 to 7. For example,
                 ' "40,150,60,170,100,70,70,120" is also the fallback when the grid has fewer
                 ' columns.
-                strVv = GView1.Columns(0).Width
+                strWidths = GView1.Columns(0).Width
                 For i = 1 To 7
                     intGridWidth(i) = GView1.Columns(i).Width
-                    strVv = strVv & "," & intGridWidth(i)
+                    strWidths = strWidths & "," & intGridWidth(i)
                 Next
             Catch ex As Exception
-                strVv = "40,150,60,170,100,70,70,120"
+                strWidths = "40,150,60,170,100,70,70,120"
             End Try
             '---- Add 2015.11.22 E N D
 
@@ -200,7 +200,7 @@ Partial Class frmMain
             vwrite.WriteLine(blnSvMode)
             vwrite.WriteLine(blnFavorite)
             vwrite.WriteLine(blnTypeDel & "," & strDelType) ''2015.10.17 Add
-            vwrite.WriteLine(strVv) ''マスグリッド列幅を保存
+            vwrite.WriteLine(strWidths) ''マスグリッド列幅を保存
             vwrite.WriteLine(intWebWidth & "," & intWebHeight) ''2016.04.08 Add WEBウィンドウサイズを保存
             vwrite.WriteLine(blnDispMode) 'Add 20.08.26
             ' Write rather than WriteLine, so the file ends without a trailing line break.
@@ -393,7 +393,7 @@ Partial Class frmMain
         End Try
     End Function
 
-    Private Sub Form1_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmMain_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing is always cancelled here. Shutdown goes only through btnEnd, which asks for
         ' confirmation and ends the process itself.
         e.Cancel = True
@@ -422,30 +422,30 @@ Partial Class frmMain
         Cursor.Current = Cursors.WaitCursor
         mainNode.Text = "コンテンツ"
         TreeView1.Nodes.Add(mainNode)
-        Dim fagNode As New TreeNode("Web Browser")
-        mainNode.Nodes.Add(fagNode)
+        Dim webNode As New TreeNode("Web Browser")
+        mainNode.Nodes.Add(webNode)
 
         Dim vCnt As Integer
         For vCnt = 0 To intWebExtCnt - 1
             Dim extNode As New TreeNode(strWebExt(vCnt))
-            fagNode.Nodes.Add(extNode)
+            webNode.Nodes.Add(extNode)
             SetFileView(strWebExt(vCnt), extNode)
         Next
         '' Favorite
         Dim FavNode As New TreeNode("お気に入り")
-        fagNode.Nodes.Add(FavNode)
+        webNode.Nodes.Add(FavNode)
         SetFileView("FAV", FavNode)
         ''url
-        Dim utlNode As New TreeNode("URL")
-        fagNode.Nodes.Add(utlNode)
-        SetFileView("URL", utlNode)
+        Dim urlNode As New TreeNode("URL")
+        webNode.Nodes.Add(urlNode)
+        SetFileView("URL", urlNode)
 
-        Dim tagNode As New TreeNode("Media Player")
-        mainNode.Nodes.Add(tagNode)
+        Dim mpNode As New TreeNode("Media Player")
+        mainNode.Nodes.Add(mpNode)
 
         For vCnt = 0 To intMPExtCnt - 1
             Dim extNode As New TreeNode(strMPExt(vCnt))
-            tagNode.Nodes.Add(extNode)
+            mpNode.Nodes.Add(extNode)
             SetFileView(strMPExt(vCnt), extNode)
         Next
         ' The SkyDrive root node is added only when a SkyDrive folder is set.
@@ -456,8 +456,8 @@ Partial Class frmMain
         End If
 
         mainNode.Expand()
-        fagNode.Expand()
-        tagNode.Expand()
+        webNode.Expand()
+        mpNode.Expand()
         TreeView1.ShowNodeToolTips = False
         Cursor.Current = Cursors.Default
     End Sub
@@ -518,8 +518,8 @@ Partial Class frmMain
         Try
             Dim selectedNode As TreeNode = CType(e.Data.GetData(GetType(TreeNode)), TreeNode)
             Dim fPath As String
-            Dim shohinArray() As String
-            Dim txtFPath As String
+            Dim aryItem() As String
+            Dim strFileName As String
 
             ' Only nodes whose path contains a dot, meaning file names, can be downloaded.
             If InStr(selectedNode.FullPath, ".", CompareMethod.Text) = 0 Then
@@ -540,9 +540,7 @@ Partial Class frmMain
                 Dim ClientPoint As Point
 
                 ClientPoint = MyTreeView.PointToClient(MyPoint)
-                MyNode = CType(sender, TreeView).GetNodeAt(ClientPoint)
-
-                selectedNode = CType(e.Data.GetData(GetType(TreeNode)), TreeNode)
+                MyNode = MyTreeView.GetNodeAt(ClientPoint)
 
                 ' Drops from the same TreeView are ignored. Only nodes dragged from another tree
                 ' are downloaded.
@@ -552,38 +550,37 @@ Partial Class frmMain
                 Else
                     ''' アップ先（左ペイン）の最終ノード（何処か）を取得
                     If InStr(MyNode.FullPath, ";", CompareMethod.Text) > 0 Then
-                        shohinArray = Strings.Split(MyNode.FullPath, ";")
+                        aryItem = Strings.Split(MyNode.FullPath, ";")
                         ' FullPath joins the ancestors with "\" and the node text holds fields
                         ' split by ";", so item 2 is the stored file path. For example, "コンテンツ\Web
                         ' Browser\PDF\[3]---;Title;C:\docs\a.pdf;..." gives "C:\docs\a.pdf", and
                         ' the text after its last "\" is "a.pdf". A title containing ";" shifts
                         ' these fields.
-                        fPath = Microsoft.VisualBasic.Right(shohinArray(2), Microsoft.VisualBasic.Len(shohinArray(2)) - InStrRev(shohinArray(2), "\"))
+                        fPath = Microsoft.VisualBasic.Right(aryItem(2), Microsoft.VisualBasic.Len(aryItem(2)) - InStrRev(aryItem(2), "\"))
                     Else
                         fPath = ""
-                        shohinArray = Nothing
+                        aryItem = Nothing
                     End If
                     '''Downloadするファイル名
-                    txtFPath = selectedNode.Text
+                    strFileName = selectedNode.Text
 
                     ' The dragged file has the same name as the entry under the drop point, so
                     ' that entry's stored path is overwritten.
-                    If fPath = txtFPath Then
+                    If fPath = strFileName Then
                         vRet = MsgBox("既存のファイルに上書き保存しますか？", MsgBoxStyle.OkCancel + MsgBoxStyle.Question, " Personal Contents Manager")
                         If vRet = vbCancel Then
                             Exit Sub
                         End If
                         bln = True
-                        Dim txtFExt As String = Microsoft.VisualBasic.Right(txtFPath, Microsoft.VisualBasic.Len(txtFPath) - InStrRev(txtFPath, "."))
-                        DownloadSkyDrive(shohinArray(2), txtFExt, bln)
+                        Dim strExt As String = Microsoft.VisualBasic.Right(strFileName, Microsoft.VisualBasic.Len(strFileName) - InStrRev(strFileName, "."))
+                        DownloadSkyDrive(aryItem(2), strExt, bln)
                         Exit Sub
                     Else
                         bln = False
-                        Dim txtPath As String = selectedNode.FullPath
                         'Mod 2016.09.30
-                        Dim extension As String = Strings.Right(txtFPath, Len(txtFPath) - InStrRev(txtFPath, "."))
+                        Dim extension As String = Strings.Right(strFileName, Len(strFileName) - InStrRev(strFileName, "."))
                         ' A different name downloads as a new file named after the dragged node.
-                        DownloadSkyDrive(txtFPath, extension, bln)
+                        DownloadSkyDrive(strFileName, extension, bln)
                     End If
                     Exit Sub
                 End If
