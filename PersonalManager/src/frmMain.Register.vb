@@ -157,7 +157,7 @@ Partial Public Class frmMain
             'お気に入り設定
             streamSave.WriteLine(blnFavorite)
             '移動設定
-            streamSave.WriteLine(CStr(blnTypeDel) & "," & CStr(strDelType))
+            streamSave.WriteLine(CStr(blnTypeDel) & "," & strDelType)
             'データベース画面に表示
             streamSave.WriteLine("40,150,60,170,100,70,70,120")
             'サムネイル画面のサイズ

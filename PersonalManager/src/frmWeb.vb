@@ -37,7 +37,7 @@ Public Class frmWeb
         Dim blnWebExt As Boolean
         Dim blnMPEXt As Boolean
         Dim j As Integer
-        Dim strPc1 As String
+        Dim strPageFile As String
 
         Try
             Me.Text = " ■Contents Viewer/Player  " & strTargetTitle
@@ -64,11 +64,11 @@ Public Class frmWeb
                 ' Pages are counted from 0. Every page file is "<folder>\NNNN.jpg" with the number
                 ' padded to four digits.
                 intPage = 0
-                strPc1 = frmMain.txtFilePath.Text
+                strPageFile = frmMain.txtFilePath.Text
                 ' Keeps the folder part of the path by cutting at the last backslash, so
                 ' "C:\Books\A\0001.jpg" gives "C:\Books\A". A path with no backslash makes Left
                 ' get -1 and throw, which the outer Catch reports before disposing the form.
-                strEBookPath = Microsoft.VisualBasic.Left(strPc1, (InStrRev(strPc1, "\", -1, vbTextCompare) - 1))
+                strEBookPath = Microsoft.VisualBasic.Left(strPageFile, (InStrRev(strPageFile, "\", -1, vbTextCompare) - 1))
                 Call SetBookMarkPage()
                 lblZoom.Visible = False
                 UpDown1.Visible = False
@@ -478,9 +478,6 @@ Public Class frmWeb
         Dim intF As Integer
         Dim strBookMarkFile As String
         Dim strW As String = strEBookPath
-        Dim strW1 As String = ""
-        Dim strW2 As String = ""
-        Dim blnFlag As Boolean = False
         Dim objSW As StreamWriter
         Dim i As Integer
         Dim blnMPEXt As Boolean
@@ -647,17 +644,17 @@ Public Class frmWeb
     End Sub
 
     Private Sub btnBookMark_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBookMark.Click
-        Dim blnS As Boolean = True
+        Dim blnNew As Boolean = True
         Dim intB As Integer
         ' Adds the current page only when the add entry is selected. A page already listed is not
         ' added twice, but the message is shown either way.
         If cmbBookMark.Text = "追加" Then
             For intB = 0 To cmbBookMark.Items.Count - 1
                 If cmbBookMark.Items(intB) = CStr(intPage) Then
-                    blnS = False
+                    blnNew = False
                 End If
             Next
-            If blnS = True Then
+            If blnNew = True Then
                 cmbBookMark.Items.Add(intPage)
             End If
             lblMsg.Text = intPage & "ﾍﾟｰｼﾞをお気に入りに追加しました。"
@@ -949,8 +946,8 @@ Public Class frmWeb
     ''' picture.
     ''' </summary>
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        Dim z1 As Integer
-        Dim z2 As Integer
+        Dim px As Integer
+        Dim py As Integer
         Dim intWidth As Integer
         Dim intHeight As Integer
         Dim strFinishFile As String
@@ -962,9 +959,9 @@ Public Class frmWeb
         intHeight = Web1.Document.Images(0).ClientRectangle.Height * CInt(UpDown1.Text) * 0.01
 
         '左座標の取得
-        z1 = Me.Left + 15 + Web1.Left
+        px = Me.Left + 15 + Web1.Left
         '上座標の取得
-        z2 = Me.Top + 45 + Web1.Top
+        py = Me.Top + 45 + Web1.Top
 
         SFD1.FileName = strTargetFile   '「ファイル名」
         SFD1.InitialDirectory = "C:\"
@@ -989,7 +986,7 @@ Public Class frmWeb
             Application.DoEvents()
             ' The capture comes after DoEvents, so the area under the closed dialog has been
             ' repainted first.
-            objGraphic.CopyFromScreen(New Point(z1, z2), New Point(0, 0), objBitMap.Size)
+            objGraphic.CopyFromScreen(New Point(px, py), New Point(0, 0), objBitMap.Size)
 
             'オブジェクトの解放
             objGraphic.Dispose()

@@ -72,7 +72,7 @@ Public Class frmWeb2
                 UpDown1.Visible = False
                 lblPercent.Visible = False
 
-                UpDown1.Text = CStr(100)
+                UpDown1.Text = "100"
             Else
                 ' Stops and closes the player and blanks the browser first, so the previous item
                 ' does not keep playing or showing while the next one loads.
@@ -105,7 +105,7 @@ Public Class frmWeb2
                     ChkImgFix.Visible = False
                     btnSave.Visible = False
 
-                    UpDown1.Text = CStr(100)
+                    UpDown1.Text = "100"
                     UpDown1.Visible = False
                     btnBookMark.Visible = False
                     cmbBookMark.Visible = False
@@ -145,7 +145,7 @@ Public Class frmWeb2
                             If blnSlideShow = False Then
                                 btnSave.Visible = True
                             End If
-                            UpDown1.Text = CStr(100)
+                            UpDown1.Text = "100"
                             btnBookMark.Visible = False
                             cmbBookMark.Visible = False
                             lblPercent.Text = "%"
