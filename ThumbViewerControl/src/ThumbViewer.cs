@@ -3,7 +3,6 @@ using System.Collections;
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
-using Microsoft.VisualBasic;
 
 namespace ThumbViewerControl
 {
@@ -83,17 +82,17 @@ namespace ThumbViewerControl
 
         public void Add(Image img)
         {
-            Bitmap floodImage;
+            Bitmap thumbImage;
             if (img.Width > img.Height)
             {
-                floodImage = new Bitmap(img, baseSize, Math.Max(1, (baseSize * img.Height) / img.Width));
+                thumbImage = new Bitmap(img, baseSize, Math.Max(1, (baseSize * img.Height) / img.Width));
             }
             else
             {
-                floodImage = new Bitmap(img, Math.Max(1, (baseSize * img.Width) / img.Height), baseSize);
+                thumbImage = new Bitmap(img, Math.Max(1, (baseSize * img.Width) / img.Height), baseSize);
             }
 
-            images.Add(floodImage);
+            images.Add(thumbImage);
             updateRowsCols();
             Graphics g = CreateGraphics();
             drawOne(g, images.Count - 1, false);
@@ -114,7 +113,7 @@ namespace ThumbViewerControl
         public void drawFrameRectangle(Graphics g, int x, int y, int w, int h, bool draw)
         {
             frameErasePen = new Pen(BackColor, 2);
-            Pen p = (Pen)(Interaction.IIf(draw, framePen, frameErasePen));
+            Pen p = draw ? framePen : frameErasePen;
             g.DrawRectangle(p, x + 2, y + 2, w - 4, h - 4);
             frameErasePen.Dispose();
         }
@@ -178,11 +177,11 @@ namespace ThumbViewerControl
             base.OnPaint(e);
 
             int firstRow, lastRow;
-            firstRow = (0 - AutoScrollPosition.Y + e.ClipRectangle.Y) / gridSize;
-            lastRow = (0 - AutoScrollPosition.Y + e.ClipRectangle.Y + e.ClipRectangle.Height) / gridSize + 1;
+            firstRow = (e.ClipRectangle.Y - AutoScrollPosition.Y) / gridSize;
+            lastRow = (e.ClipRectangle.Bottom - AutoScrollPosition.Y) / gridSize + 1;
             int firstItem = firstRow * cols;
-            var loopTo = Math.Min(lastRow * cols, images.Count) - 1;
-            for (int i = firstItem; i <= loopTo; i++)
+            int lastItem = Math.Min(lastRow * cols, images.Count) - 1;
+            for (int i = firstItem; i <= lastItem; i++)
             {
                 drawOne(e.Graphics, i, i == _selectedIndex);
             }
