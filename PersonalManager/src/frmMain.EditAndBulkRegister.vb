@@ -21,7 +21,6 @@ Partial Public Class frmMain
         Dim strKes As String
         Dim strSQL As String
         Dim cm As OleDbCommand
-        Dim ToolTip1 As ToolTip = Me.ToolTip1
         Dim intId As Integer
         Dim intI As Integer
 

@@ -10,8 +10,6 @@ Partial Public Class frmMain
 
     Private Sub btnApp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApp.Click
 
-        Dim intLineNo As Integer = 0
-
         System.Windows.Forms.Application.DoEvents()
 
         Try

@@ -12,7 +12,6 @@ Partial Public Class frmMain
         Dim wfoParent As WebFolderInfo
         Dim Sky1 As New SkyDriveWebClient
         Dim blnExist As Boolean
-        Dim tmpNode As New TreeNode
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         ' 600000 ms is ten minutes, for large downloads.
         Sky1.Timeout = 600000      'SkyDriveのタイムアウト警告を回避

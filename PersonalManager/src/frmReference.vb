@@ -100,8 +100,6 @@ Public Class frmReference
             End If
         Catch
         End Try
-        If frmWeb2.Visible Then
-        End If
     End Sub
 
     Private Sub chkRepeat_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkRepeat.CheckStateChanged

@@ -465,9 +465,6 @@ Public Class frmWeb2
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Dim ans As Integer
         Dim strPath As String = strEBookPath
-        Dim strValue As String = ""
-        Dim strResult As String = ""
-        Dim blnFound As Boolean = False
         Dim i As Integer
         Dim strFile As String
         Dim blnMP As Boolean
@@ -1081,7 +1078,6 @@ Public Class frmWeb2
     ''' until that program exits.
     ''' </summary>
     Private Sub btnApp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApp.Click
-        Dim hDC As Integer = 0
 
         Application.DoEvents()
 
