@@ -276,8 +276,8 @@ Partial Public Class frmMain
                 Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
                 Dim cn2 As New OleDbConnection(strConn)
-                Dim strSerch As String = "SELECT Max(id) As max_id from mypc_data"
-                Dim cm2 As New OleDbCommand(strSerch, cn2)
+                Dim strSearch As String = "SELECT Max(id) As max_id from mypc_data"
+                Dim cm2 As New OleDbCommand(strSearch, cn2)
                 cn2.Open()
                 reader = cm2.ExecuteReader()
 
@@ -533,8 +533,8 @@ Partial Public Class frmMain
                 Windows.Forms.Application.DoEvents()
 
                 Dim cn2 As New OleDbConnection(strConn)
-                Dim strSerch As String = "SELECT Max(id) As max_id from mypc_data"
-                Dim cm2 As New OleDbCommand(strSerch, cn2)
+                Dim strSearch As String = "SELECT Max(id) As max_id from mypc_data"
+                Dim cm2 As New OleDbCommand(strSearch, cn2)
                 cn2.Open()
                 reader = cm2.ExecuteReader()
 

@@ -547,11 +547,8 @@ Partial Public Class frmMain
             Dim obj As Windows.Forms.DataObject
             Dim effects As Windows.Forms.DragDropEffects
 
-            Dim vTemp() As String
-            ReDim vTemp(0)
-            vTemp(0) = strData(2)
-
-            files = vTemp
+            ReDim files(0)
+            files(0) = strData(2)
 
             obj = New Windows.Forms.DataObject(Windows.Forms.DataFormats.FileDrop, files)
             effects = Windows.Forms.DragDropEffects.Copy

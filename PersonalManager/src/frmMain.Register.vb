@@ -93,9 +93,9 @@ Partial Public Class frmMain
         Dim streamSave As System.IO.StreamWriter
         Dim strINIFile As String
         Dim strEncStr As String
-        Dim lngBuf As Integer
-        Dim strUserType As String
-        Dim strUserTypeDel As String
+        Dim intI As Integer
+        Dim strWebTypes As String
+        Dim strMPTypes As String
 
         Dim strError As String = ""
 
@@ -103,8 +103,8 @@ Partial Public Class frmMain
             '.iniファイルの場所を作成
             strINIFile = strMDBFolder & "\MCM.ini"
 
-            strUserType = ""
-            strUserTypeDel = ""
+            strWebTypes = ""
+            strMPTypes = ""
             'iniファイル上書き保存
             streamSave = New System.IO.StreamWriter(strINIFile)
             'Skyフォルダ
@@ -133,19 +133,19 @@ Partial Public Class frmMain
             End If
             '拡張子関連
             'Web
-            strUserType = strWebExt(0)
+            strWebTypes = strWebExt(0)
             ' Joins the first intWebExtCnt entries with commas, so htm and html with a count of 2
             ' give htm,html. Element 0 is written even when the count is 0.
-            For lngBuf = 1 To intWebExtCnt - 1
-                strUserType = strUserType & "," & strWebExt(lngBuf)
+            For intI = 1 To intWebExtCnt - 1
+                strWebTypes = strWebTypes & "," & strWebExt(intI)
             Next
-            streamSave.WriteLine(strUserType)
+            streamSave.WriteLine(strWebTypes)
             'WindowsMedia関連
-            strUserTypeDel = strMPExt(0)
-            For lngBuf = 1 To intMPExtCnt - 1
-                strUserTypeDel = strUserTypeDel & "," & strMPExt(lngBuf)
+            strMPTypes = strMPExt(0)
+            For intI = 1 To intMPExtCnt - 1
+                strMPTypes = strMPTypes & "," & strMPExt(intI)
             Next
-            streamSave.WriteLine(strUserTypeDel)
+            streamSave.WriteLine(strMPTypes)
             'フォームサイズ
             streamSave.WriteLine(CStr(Me.Width) & "," & CStr(Me.Height))
             '一覧プレビュー関連

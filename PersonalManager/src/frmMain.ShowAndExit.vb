@@ -287,7 +287,7 @@ Partial Class frmMain
 
     Friend Sub DispDBList(Optional ByVal vAdapter As OleDbDataAdapter = Nothing)
         Dim ComCon As OleDbConnection
-        Dim ComCon2 As OleDbDataAdapter
+        Dim ComAdapter As OleDbDataAdapter
         Dim vCnt As Integer
 
         Try
@@ -298,9 +298,9 @@ Partial Class frmMain
             ComCon = New OleDbConnection(strConn)
             ' The column order here fixes the grid indices 0 to 7 used below and in btnDisp: 0 is
             ' ID, 1 is title, 2 is type and 3 is file name.
-            ComCon2 = If(vAdapter, New OleDbDataAdapter("SELECT ID, タイトル, タイプ, ファイル名 , 登録者, 作成日, 登録日, 説明 from Mypc_data order by id", ComCon))
+            ComAdapter = If(vAdapter, New OleDbDataAdapter("SELECT ID, タイトル, タイプ, ファイル名 , 登録者, 作成日, 登録日, 説明 from Mypc_data order by id", ComCon))
             dtSet.Reset()
-            ComCon2.Fill(dtSet, "アドレステーブル")
+            ComAdapter.Fill(dtSet, "アドレステーブル")
 
             GView1.DataSource = dtSet.Tables(0)
 
@@ -320,7 +320,7 @@ Partial Class frmMain
             GView1.Columns(6).Width = intGridWidth(6)
             GView1.Columns(7).Width = intGridWidth(7)
 
-            ComCon2.Dispose()
+            ComAdapter.Dispose()
             ComCon.Close()
 
             GView1.RowsDefaultCellStyle.BackColor = Color.Silver

@@ -119,7 +119,7 @@ Partial Public Class frmMain
     Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) _
     Handles TreeView1.AfterSelect
         Dim strData() As String
-        Dim iStep1, iStep2 As Long
+        Dim lngLen, lngPos As Long
 
         Try
             If frmWeb.Visible Then
@@ -140,15 +140,15 @@ Partial Public Class frmMain
             ' date. A node with fewer than five fields throws, and the outer Catch ignores it.
             strData = Split(e.Node.Text, ";")
             strTargetFile = strData(2)
-            iStep1 = Len(strData(2))
-            iStep2 = InStrRev(strData(2), ".")
+            lngLen = Len(strData(2))
+            lngPos = InStrRev(strData(2), ".")
             If InStr(strTargetFile, "http://") > 0 Or InStr(strTargetFile, "https://") > 0 Then
                 strTargetType = "URL"
             Else
                 ' The type is the text after the last dot. "C:\docs\report.pdf" has length 18 with
                 ' the dot at 15, so Right(…, 3) gives "pdf". Without a dot, InStrRev gives 0 and
                 ' the whole path is returned.
-                strTargetType = Microsoft.VisualBasic.Right(strData(2), iStep1 - iStep2)  '拡張子の判定＆編集
+                strTargetType = Microsoft.VisualBasic.Right(strData(2), lngLen - lngPos)  '拡張子の判定＆編集
             End If
             strTargetTitle = Trim(strData(1))
             Label4.Text = "作成日：" & strData(4)
@@ -392,11 +392,11 @@ Partial Public Class frmMain
 
         If txtFilePath.Text = "" Then Exit Sub
         Try
-            Dim iStep1, iStep2 As Integer
+            Dim intLen, intPos As Integer
             strTargetFile = txtFilePath.Text
-            iStep1 = Len(txtFilePath.Text)
-            iStep2 = InStrRev(txtFilePath.Text, "\")
-            Dim strFileName As String = Microsoft.VisualBasic.Right(txtFilePath.Text, iStep1 - iStep2)
+            intLen = Len(txtFilePath.Text)
+            intPos = InStrRev(txtFilePath.Text, "\")
+            Dim strFileName As String = Microsoft.VisualBasic.Right(txtFilePath.Text, intLen - intPos)
             strTargetTitle = txtTitle.Text
             ' A URL is of type URL; a file's type is the extension of its name, in upper case.
             If InStr(strTargetFile, "http://") > 0 Or InStr(strTargetFile, "https://") > 0 Then
