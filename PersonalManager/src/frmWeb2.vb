@@ -1035,8 +1035,8 @@ Public Class frmWeb2
 
         ' The capture origin is the form's screen position plus fixed offsets and the browser's
         ' position. Whatever is on screen there is captured.
-        px = CInt(Me.Left + 15 + Web1.Left)
-        py = CInt(Me.Top + 45 + Web1.Top)
+        px = Me.Left + 15 + Web1.Left
+        py = Me.Top + 45 + Web1.Top
 
         SFD1.FileName = strTargetFile
         SFD1.InitialDirectory = "C:\"
