@@ -6,7 +6,7 @@ Imports System.Security.Cryptography
 ''' <summary>
 ''' Settings and state shared by all forms, and the helpers they call.
 ''' </summary>
-Module Module1
+Module modCommon
 
     Public intSelectLine As Integer
     Public intSelectID As Integer
