@@ -179,7 +179,6 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim strIniFile As String = strMDBFolder & "\" & "MCM.ini"
         Dim blnCheck As Boolean                'チェック結果
 
         TreeView1.ContextMenuStrip = CMS1
