@@ -200,8 +200,8 @@ Partial Public Class frmMain
         Dim rsd As String
 
         'データベース内の該当レコードを読み込む
-        Dim cn1 As String = "SELECT Max(id) As max_id from mypc_data"
-        Dim cm1 As New OleDbCommand(cn1, cn)
+        Dim strSQL As String = "SELECT Max(id) As max_id from mypc_data"
+        Dim cm1 As New OleDbCommand(strSQL, cn)
         Dim rd As OleDbDataReader
 
         ' Open and ExecuteReader sit outside any Try, so a connection or query error here is
@@ -262,7 +262,7 @@ Partial Public Class frmMain
                 ' OleDb ignores parameter names and binds by position, so the Add calls below must
                 ' stay in placeholder order: title, type, name, image, user. The ID and the two
                 ' dates go into the SQL text directly.
-                cn1 = "INSERT INTO mypc_data (ID, タイトル, タイプ, ファイル名, Datum, 登録者, 作成日, 登録日)" _
+                strSQL = "INSERT INTO mypc_data (ID, タイトル, タイプ, ファイル名, Datum, 登録者, 作成日, 登録日)" _
                     & " " & "VALUES " _
                     & "(" & lngID & ", " _
                     & "@title, " _
@@ -272,7 +272,7 @@ Partial Public Class frmMain
                     & "@user, " _
                     & "'" & crd & "', " _
                     & "'" & rsd & "')"
-                Dim cmd As New OleDbCommand(cn1, cn)
+                Dim cmd As New OleDbCommand(strSQL, cn)
                 cmd.Parameters.AddWithValue("@title", If(vstrTitle, ""))
                 cmd.Parameters.AddWithValue("@type", If(StrConv(vstrTypeName, VbStrConv.Uppercase), ""))
                 ' Only the part after the last backslash is stored, so C:\docs\a.pdf gives a.pdf.
@@ -319,7 +319,7 @@ Partial Public Class frmMain
                 ' A skipped duplicate leaves bRet True, so the caller reports success even though
                 ' nothing was inserted.
                 If Not blnExist Then
-                    cn1 = "INSERT INTO mypc_data (ID, タイトル, タイプ, ファイル名, 登録者, 作成日, 登録日)" _
+                    strSQL = "INSERT INTO mypc_data (ID, タイトル, タイプ, ファイル名, 登録者, 作成日, 登録日)" _
                         & " " & "VALUES " _
                         & "(" & lngID & ", " _
                         & "@title, " _
@@ -328,7 +328,7 @@ Partial Public Class frmMain
                         & "@user, " _
                         & "'" & crd & "', " _
                         & "'" & rsd & "')"
-                    Dim cmx As New OleDbCommand(cn1, cn)
+                    Dim cmx As New OleDbCommand(strSQL, cn)
                     cmx.Parameters.AddWithValue("@title", If(vstrTitle, ""))
                     cmx.Parameters.AddWithValue("@type", If(strTPN, ""))
                     cmx.Parameters.AddWithValue("@name", If(fs, ""))
@@ -410,7 +410,7 @@ Partial Public Class frmMain
                 Dim strName As String
                 'ファイル名設定
                 strName = Strings.Right(vstrFilePath, Len(vstrFilePath) - InStrRev(vstrFilePath, "\", , CompareMethod.Text))
-                Dim cn1 As String = "INSERT INTO mypc_data (ID, タイトル, タイプ, ファイル名, Datum, 登録者, 作成日, 登録日)" _
+                Dim strSQL As String = "INSERT INTO mypc_data (ID, タイトル, タイプ, ファイル名, Datum, 登録者, 作成日, 登録日)" _
                     & " " & "VALUES " _
                     & "(" & vlngID & ", " _
                     & "@title, " _
@@ -420,7 +420,7 @@ Partial Public Class frmMain
                     & "@user, " _
                     & "'" & crd & "', " _
                     & "'" & rsd & "')"
-                Dim cmd As New OleDbCommand(cn1, cn)
+                Dim cmd As New OleDbCommand(strSQL, cn)
                 cmd.Parameters.AddWithValue("@title", If(vstrTitle, ""))
                 cmd.Parameters.AddWithValue("@type", If(StrConv(vstrTypeName, VbStrConv.Uppercase), ""))
                 cmd.Parameters.AddWithValue("@name", strName)
