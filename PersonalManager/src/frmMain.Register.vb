@@ -292,7 +292,6 @@ Partial Public Class frmMain
                     cmd.ExecuteNonQuery()
                 Catch
                     Cursor.Current = System.Windows.Forms.Cursors.Default
-                    Me.Cursor = System.Windows.Forms.Cursors.Default
                     cn.Close()
                     bRet = False
                     Return bRet
@@ -335,7 +334,7 @@ Partial Public Class frmMain
                     cmx.Parameters.AddWithValue("@user", If(vstrCreateUser, ""))
                     cn.Open()
                     ' This insert has no inner Try, so a failure here goes to the outer Catch, which
-                    ' closes the connection and returns False.
+                    ' returns False.
                     cmx.ExecuteNonQuery()
                     cn.Close()
                 End If
@@ -344,10 +343,12 @@ Partial Public Class frmMain
         Catch ex As Exception
             'エラー
             Cursor.Current = System.Windows.Forms.Cursors.Default
-            Me.Cursor = System.Windows.Forms.Cursors.Default
-            cn.Close()
             bRet = False
             Exit Try
+        Finally
+            ' Also on a failure or an early return: the wait cursor goes and the connection closes.
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            cn.Close()
         End Try
 
         Return bRet
@@ -434,7 +435,6 @@ Partial Public Class frmMain
                     cmd.ExecuteNonQuery()
                 Catch
                     Cursor.Current = System.Windows.Forms.Cursors.Default
-                    Me.Cursor = System.Windows.Forms.Cursors.Default
                     cn.Close()
                     bRet = False
                     Return bRet
@@ -479,10 +479,12 @@ Partial Public Class frmMain
         Catch ex As Exception
             'エラー
             Cursor.Current = System.Windows.Forms.Cursors.Default
-            Me.Cursor = System.Windows.Forms.Cursors.Default
-            cn.Close()
             bRet = False
             Exit Try
+        Finally
+            ' Also on a failure or an early return: the wait cursor goes and the connection closes.
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            cn.Close()
         End Try
 
         Return bRet

@@ -53,7 +53,6 @@ Partial Class frmMain
                 Loop
             Catch ex As Exception
                 MsgBox("読込みに失敗しました。", MsgBoxStyle.Exclamation, " Personal Contents Manager")
-                cn.Close()
                 Exit Sub
             End Try
             dr3.Close()
@@ -92,12 +91,10 @@ Partial Class frmMain
                     frmWeb.Show()
 
                 Catch ex As Exception
-                    cn.Close()
                     MsgBox("読込みに失敗しました。", MsgBoxStyle.Exclamation, " Personal Contents Manager")
                 End Try
                 Exit Sub
             End If
-            cn.Close()
             ''-----
             grpResist.Enabled = False
             ' Both groups are disabled while contents are shown, and this handler never enables
@@ -126,6 +123,9 @@ Partial Class frmMain
             Catch ex As Exception
             End Try
         Catch Exp As Exception
+        Finally
+            ' Whichever way the handler leaves, the database connection is closed.
+            cn.Close()
         End Try
     End Sub
 
