@@ -38,12 +38,12 @@ namespace ThumbViewerControl
 
         protected override void Dispose(bool disposing)
         {
-            if (disposing && components != null)
-            {
-                components.Dispose();
-            }
             if (disposing)
             {
+                if (components != null)
+                {
+                    components.Dispose();
+                }
                 foreach (Image img in images)
                 {
                     img.Dispose();
